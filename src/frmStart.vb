@@ -252,6 +252,10 @@ Public Class frmStart
                     "Rennovio Publishing" & vbCrLf & _
                     "P.O.Box 000" & vbCrLf & _
                     "Springfield, ST 00001")
+                    ' The deliver report goes on top of the proof copy, on the printer picked in
+                    ' Check/Change Printer Settings.
+                    buildSum(tolRecipe)
+                    pdoc1.Print()
                 Else
                     MessageBox.Show("File Not Fund!")
                     Exit Sub
@@ -460,7 +464,7 @@ Public Class frmStart
 
 
 
-    Private Sub Preparetally(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs)
+    Private Sub Preparetally(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles pdoc1.BeginPrint
 
         ' This must run before the first page is printed, because Printtally reads from srSummary
         ' and never opens it. It throws if buildSum produced no summary.txt.
@@ -468,7 +472,7 @@ Public Class frmStart
 
     End Sub
 
-    Private Sub Finishedtally(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs)
+    Private Sub Finishedtally(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles pdoc1.EndPrint
 
         ' This closes the reader opened in Preparetally so the next print job can open summary.txt
         ' again.
@@ -476,7 +480,7 @@ Public Class frmStart
 
     End Sub
 
-    Private Sub Printtally(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub Printtally(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles pdoc1.PrintPage
 
         Dim line As String
         Dim count As Integer
@@ -510,6 +514,70 @@ Public Class frmStart
             e.HasMorePages = True
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Copies every recipe of the database named on the command line, with its parts, to the end
+    ''' of the open book's section that has the same letter; a recipe whose letter the book has no
+    ''' section for is left out.
+    ''' </summary>
+    Private Sub btnMerge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMerge.Click
+        Dim currentCursor As Cursor = Cursor.Current
+        Try
+            Cursor.Current = Cursors.WaitCursor
+            Dim source As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & cmdParam.Trim(Chr(34)))
+            Dim recipes As New DataTable
+            Dim objCommand As New OleDb.OleDbCommand("SELECT CusRecipes.id,CusCategory.CategoryID,Title,Subtitle,Subheading,Ingredients,Method,Submitter,RecipeNotes,Symbol,MultiPart " & _
+                "FROM CusRecipes INNER JOIN CusCategory ON CusRecipes.Category=CusCategory.id ORDER BY CusCategory.CategoryID,Sequency", source)
+            source.Open()
+            Dim daSource As New OleDb.OleDbDataAdapter(objCommand)
+            daSource.Fill(recipes)
+
+            Dim objConnection As New OleDb.OleDbConnection(strConn)
+            Dim merged As Integer = 0
+            Dim recipe As DataRow
+            objConnection.Open()
+            For Each recipe In recipes.Rows
+                objCommand = New OleDb.OleDbCommand("SELECT id FROM CusCategory WHERE BookID=? AND CategoryID=?", objConnection)
+                objCommand.Parameters.AddWithValue("BookID", g_bookid)
+                objCommand.Parameters.AddWithValue("CategoryID", recipe("CategoryID"))
+                Dim section As Object = objCommand.ExecuteScalar()
+                If section Is Nothing Then Continue For
+
+                objCommand = New OleDb.OleDbCommand("INSERT INTO CusRecipes(Category,Title,Subtitle,Subheading,Ingredients,Method,Submitter,RecipeNotes,Symbol,MultiPart,Sequency) " & _
+                    "VALUES(?,?,?,?,?,?,?,?,?,?,?)", objConnection)
+                objCommand.Parameters.AddWithValue("Category", section)
+                Dim i As Integer
+                For i = 2 To 10
+                    objCommand.Parameters.AddWithValue(recipes.Columns(i).ColumnName, recipe(i))
+                Next
+                objCommand.Parameters.AddWithValue("Sequency", getSequency(section))
+                objCommand.ExecuteNonQuery()
+                Dim newID As Integer = New OleDb.OleDbCommand("SELECT MAX(id) FROM CusRecipes", objConnection).ExecuteScalar()
+
+                Dim parts As New DataTable
+                objCommand = New OleDb.OleDbCommand("SELECT Subheading,Ingredients,Method FROM CusRecipeTemp WHERE RecipeID=? ORDER BY id", source)
+                objCommand.Parameters.AddWithValue("RecipeID", recipe("id"))
+                daSource = New OleDb.OleDbDataAdapter(objCommand)
+                daSource.Fill(parts)
+                Dim part As DataRow
+                For Each part In parts.Rows
+                    objCommand = New OleDb.OleDbCommand("INSERT INTO CusRecipeTemp(RecipeID,Subheading,Ingredients,Method) VALUES(?,?,?,?)", objConnection)
+                    objCommand.Parameters.AddWithValue("RecipeID", newID)
+                    objCommand.Parameters.AddWithValue("Subheading", part(0))
+                    objCommand.Parameters.AddWithValue("Ingredients", part(1))
+                    objCommand.Parameters.AddWithValue("Method", part(2))
+                    objCommand.ExecuteNonQuery()
+                Next
+                merged += 1
+            Next
+            objConnection.Close()
+            source.Close()
+            Cursor.Current = currentCursor
+            MessageBox.Show(merged & " recipe(s) have been merged.")
+        Catch
+            errHandle()
+        End Try
     End Sub
 
     Private Sub btnBook_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBook.Click
