@@ -28,7 +28,14 @@ Namespace Global.System.Data.OleDb
 
         Public Sub Open()
             Inner.Open()
-            Using pragma As New SqliteCommand("PRAGMA foreign_keys=ON", Inner)
+            EnforceKeys(Inner)
+        End Sub
+
+        ''' <summary>
+        ''' Foreign keys are enforced on every opening, as the schema's cascades need.
+        ''' </summary>
+        Friend Shared Sub EnforceKeys(ByVal connection As SqliteConnection)
+            Using pragma As New SqliteCommand("PRAGMA foreign_keys=ON", connection)
                 pragma.ExecuteNonQuery()
             End Using
         End Sub
@@ -177,7 +184,17 @@ Namespace Global.System.Data.OleDb
         ''' While a command builder is attached, added and deleted rows are inserted and deleted too.
         ''' </summary>
         Public Function Update(ByVal table As DataTable) As Integer
-            Return Inner.Update(table)
+            Dim connection As SqliteConnection = Inner.SelectCommand.Connection
+            Dim wasClosed As Boolean = connection.State = ConnectionState.Closed
+            If wasClosed Then
+                connection.Open()
+                OleDbConnection.EnforceKeys(connection)
+            End If
+            Try
+                Return Inner.Update(table)
+            Finally
+                If wasClosed Then connection.Close()
+            End Try
         End Function
     End Class
 

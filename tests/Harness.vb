@@ -20,7 +20,10 @@ Public Module Harness
     Public Sub Main(ByVal args() As String)
         ticker.Interval = 50
         ticker.Start()
-        For Each t As Type In GetType(Harness).Assembly.GetTypes()
+        Dim modules As New List(Of Type)(GetType(Harness).Assembly.GetTypes())
+        ' Exit ends the program's message loops, so its tests run last.
+        modules.Sort(Function(a, b) If(a.Name = "ExitTests", 1, 0) - If(b.Name = "ExitTests", 1, 0))
+        For Each t As Type In modules
             If Not t.Name.EndsWith("Tests") Then Continue For
             For Each m As MethodInfo In t.GetMethods(BindingFlags.Public Or BindingFlags.Static Or BindingFlags.DeclaredOnly)
                 If m.ReturnType Is GetType(Void) AndAlso m.GetParameters().Length = 0 AndAlso (args.Length = 0 OrElse m.Name.Contains(args(0))) Then Run(m)
@@ -173,7 +176,7 @@ Public Module Harness
 
     Public Function Find(ByVal owner As Control, ByVal text As String) As Button
         For Each c As Control In owner.Controls
-            If TypeOf c Is Button AndAlso c.Text.Replace("&", "").Replace("  ", " ").Trim() = text Then Return CType(c, Button)
+            If TypeOf c Is Button AndAlso c.Visible AndAlso System.Text.RegularExpressions.Regex.Replace(c.Text.Replace("&", ""), "\s+", " ").Trim() = text Then Return CType(c, Button)
             Dim inner As Button = Find(c, text)
             If inner IsNot Nothing Then Return inner
         Next
@@ -185,10 +188,13 @@ Public Module Harness
     ''' </summary>
     Public Sub Click(ByVal owner As Control, ByVal text As String)
         Dim b As Button = Find(owner, text)
-        Check(b IsNot Nothing, "no button " & text)
-        Check(b.Visible AndAlso b.Enabled, "button " & text & " is not usable")
-        b.PerformClick()
-        Application.DoEvents()
+        Check(b IsNot Nothing, "no button " & text & " on the screen")
+        Click(b)
+    End Sub
+
+    Public Sub Click(ByVal b As Control)
+        Check(b.Visible AndAlso b.Enabled, b.Text & " is not usable")
+        Happen(b, "Click")
     End Sub
 
     ''' <summary>
@@ -213,8 +219,11 @@ Public Module Harness
         Press(box, Keys.Enter)
     End Sub
 
-    Public Sub DoubleClick(ByVal target As Control)
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {EventArgs.Empty})
+    ''' <summary>
+    ''' Raises a control's event the way Windows does, by its On method: "DoubleClick", "Leave"...
+    ''' </summary>
+    Public Sub Happen(ByVal target As Control, ByVal eventName As String)
+        GetType(Control).GetMethod("On" & eventName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {EventArgs.Empty})
         Application.DoEvents()
     End Sub
 
@@ -255,7 +264,7 @@ Public Module Harness
                 unexpected = "timed out on " & f.Text
                 f.DialogResult = DialogResult.Cancel
             End If
-            If Not f.Modal OrElse Not f.Visible OrElse seen.Contains(f) Then Continue For
+            If Not f.Modal OrElse Not f.Visible OrElse Not f.Enabled OrElse seen.Contains(f) Then Continue For
             seen.Add(f)
             Dim text As String = MessageText(f)
             If text IsNot Nothing Then Messages.Add(text)
