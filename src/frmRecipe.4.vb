@@ -259,11 +259,11 @@ Partial Public Class frmRecipe
                     Dim RecNum As Integer = Integer.Parse(txtMoveRecipe.Text)
                     If RecNum <= 0 OrElse RecNum > listRecipe.Items.Count Then
                         MessageBox.Show(CStr(RecNum) & " is a invalid number!")
+                        txtMoveRecipe.Text = ""
+                        txtMoveRecipe.Focus()
                     Else
                         txtBeforeRecipe.Focus()
                     End If
-                    txtMoveRecipe.Text = ""
-                    txtMoveRecipe.Focus()
                 End If
             End If
         Catch

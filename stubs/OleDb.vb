@@ -23,7 +23,7 @@ Namespace Global.System.Data.OleDb
             Dim builder As New DbConnectionStringBuilder()
             builder.ConnectionString = connectionString
             Dim file As String = CStr(builder("Data Source")).Replace("\"c, Path.DirectorySeparatorChar)
-            Inner = New SqliteConnection("Data Source=" & file & ";FailIfMissing=True")
+            Inner = New SqliteConnection("Data Source=" & file & ";FailIfMissing=True;Journal Mode=Wal")
         End Sub
 
         Public Sub Open()

@@ -80,13 +80,14 @@ Public Module Harness
         cmdParam = ""
     End Sub
 
+    ''' <summary>
+    ''' Makes a database from the schema, as the build does.
+    ''' </summary>
     Public Sub CreateDatabase(ByVal fileName As String)
-        Using cn As New SqliteConnection("Data Source=" & fileName)
-            cn.Open()
-            Using cmd As New SqliteCommand(File.ReadAllText(Path.Combine(Application.StartupPath, "schema.sql")), cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
+        Dim schema As String = Path.Combine(Application.StartupPath, "schema.sql")
+        Dim p As Process = Process.Start(New ProcessStartInfo("sqlite3", """" & fileName & """ "".read '" & schema & "'""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
     End Sub
 
     Private Function Command(ByVal cn As SqliteConnection, ByVal sql As String, ByVal values() As Object) As SqliteCommand
@@ -100,7 +101,7 @@ Public Module Harness
     End Function
 
     Private Function Connect(ByVal fileName As String) As SqliteConnection
-        Dim cn As New SqliteConnection("Data Source=" & If(fileName, Path.Combine(Application.StartupPath, "shortcut.mdb")))
+        Dim cn As New SqliteConnection("Data Source=" & If(fileName, Path.Combine(Application.StartupPath, "shortcut.mdb")) & ";Journal Mode=Wal")
         cn.Open()
         Return cn
     End Function
