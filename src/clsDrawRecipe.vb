@@ -104,7 +104,7 @@ Public Class clsDrawRecipe
         ' "". strSymbol is rewritten in place to a full path, so it must hold only the bare
         ' symbol code when DrawTitle runs.
         If strSymbol <> "" Then
-            strSymbol = Application.StartupPath & "\FCSYM" & strSymbol & ".BMP"
+            strSymbol = System.IO.Path.Combine(Application.StartupPath, "FCSYM" & strSymbol & ".bmp")
         Else
             strSymbol = ""
         End If
@@ -534,7 +534,7 @@ Public Class clsDrawRecipe
 
             ' output.png in the startup folder is overwritten on each call. If a failure
             ' happens before this line, errHandle runs and no file is written.
-            bmp.Save(Application.StartupPath & "\output.png", System.Drawing.Imaging.ImageFormat.Png)
+            bmp.Save(System.IO.Path.Combine(Application.StartupPath, "output.png"), System.Drawing.Imaging.ImageFormat.Png)
             bmp.Dispose()
             g.Dispose()
         Catch

@@ -633,8 +633,8 @@ Partial Public Class frmRecipe
                 ' The symbol value picks a bitmap named FCSYM<symbol>.bmp in the startup folder. A
                 ' missing file throws and goes to errHandle. Image.FromFile keeps the file open
                 ' while the image is in use.
-                pbSymbol.Image = Image.FromFile(Application.StartupPath & "\FCSYM" & _
-                                                      tbRecipe.Rows(rowID).Item("Symbol") & ".bmp")
+                pbSymbol.Image = Image.FromFile(System.IO.Path.Combine(Application.StartupPath, "FCSYM" & _
+                                                      tbRecipe.Rows(rowID).Item("Symbol") & ".bmp"))
             Else
                 pbSymbol.Image = Nothing
             End If

@@ -529,7 +529,7 @@ Partial Public Class frmRecipe
                 If symbolForm.symbolID <> "" Then
                     ' The image file name is built from the symbol id; for example, id "12" loads
                     ' FCSYM12.bmp from the application folder.
-                    pbSymbol.Image = System.Drawing.Image.FromFile(Application.StartupPath & "\FCSYM" & symbolForm.symbolID & ".bmp")
+                    pbSymbol.Image = System.Drawing.Image.FromFile(System.IO.Path.Combine(Application.StartupPath, "FCSYM" & symbolForm.symbolID & ".bmp"))
                 Else
                     ' An empty symbol id clears the picture and stores an empty value.
                     pbSymbol.Image = Nothing

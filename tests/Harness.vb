@@ -62,9 +62,8 @@ Public Module Harness
         Messages.Clear()
         unexpected = Nothing
         deadline = DateTime.Now.AddSeconds(90)
-        Dim work As String = Path.Combine(Path.GetTempPath(), "shortcut-tests")
-        Environment.CurrentDirectory = Path.GetTempPath()
-        If Directory.Exists(work) Then Directory.Delete(work, True)
+        ' A folder of its own for each test, since "C:" is not a name MONO_IOMAP lets one delete.
+        Dim work As String = Path.Combine(Path.GetTempPath(), "shortcut-tests", CStr(Process.GetCurrentProcess().Id), CStr(passed + failed))
         Directory.CreateDirectory(Path.Combine(work, "C:/Temp"))
         Environment.CurrentDirectory = work
         For Each f As String In Directory.GetFiles(Application.StartupPath, "shortcut.mdb*")
@@ -281,7 +280,7 @@ Public Module Harness
                                          Try
                                              handler(f)
                                          Catch ex As Exception
-                                             unexpected = f.Text & ": " & ex.Message
+                                             unexpected = f.Text & ": " & ex.ToString()
                                              f.DialogResult = DialogResult.Cancel
                                          End Try
                                      End Sub))
