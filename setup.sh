@@ -3,7 +3,7 @@
 # cups-pdf queue "PDF" made the default, which prints pages as PDF files in $HOME/PDF.
 set -e
 packages="mono-devel libmono-system-windows-forms4.0-cil libmono-sqlite4.0-cil sqlite3 xvfb xauth
-  cups printer-driver-cups-pdf poppler-utils hunspell-en-us fonts-dejavu-core"
+  cups printer-driver-cups-pdf poppler-utils hunspell-en-us fonts-dejavu-core fonts-liberation"
 missing=$(for p in $packages; do dpkg -s "$p" >/dev/null 2>&1 || echo "$p"; done)
 if [ -n "$missing" ]; then
   apt-get update -q

@@ -8,6 +8,8 @@ bash setup.sh
 mkdir -p "work/C:/Temp"
 cd work
 export MONO_IOMAP=all
+# The forms' Windows fonts are matched to free fonts of the same widths.
+export FONTCONFIG_FILE=$PWD/../fonts.conf
 if [ -n "$DISPLAY" ]; then
   exec mono ../src/bin/Debug/net48/ShortCut.exe "$@"
 else

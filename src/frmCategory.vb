@@ -174,6 +174,9 @@ Public Class frmCategory
         Dim tableStyle As New DataGridTableStyle
         tableStyle.MappingName = dataView.Table.TableName
         tableStyle.RowHeadersVisible = False
+        ' The cells take the table style's colour, black, as on Windows: Mono paints them in the
+        ' grid's own colour, which the designer set to white.
+        dgDivider.ForeColor = SystemColors.WindowText
 
         Dim columnSection As New DataGridTextBoxColumn
         With columnSection

@@ -15,7 +15,7 @@ Public Class frmMain
         MyBase.New()
         Me.Text = "ShortCut"
         Me.IsMdiContainer = True
-        Me.WindowState = FormWindowState.Maximized
+        Me.ClientSize = New System.Drawing.Size(800, 600)
     End Sub
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
