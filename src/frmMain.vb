@@ -8,6 +8,7 @@ Public Class frmMain
         ' frmStart shows Merge Recipes only when the program is started with an argument.
         cmdParam = Command()
         getLicenseKey()
+        Application.AddMessageFilter(New LineBreakFilter)
         Application.Run(New frmMain)
     End Sub
 
