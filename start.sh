@@ -8,6 +8,7 @@ bash setup.sh
 mkdir -p "work/C:/Temp"
 cd work
 export MONO_IOMAP=all
+export LC_ALL=en_US.ISO-8859-1
 # The forms' Windows fonts are matched to free fonts of the same widths.
 export FONTCONFIG_FILE=$PWD/../fonts.conf
 if [ -n "$DISPLAY" ]; then

@@ -32,6 +32,7 @@ Public Module SubmitTests
         Exec("INSERT INTO CusRecipeTemp(RecipeID,Subheading,Ingredients,Method) VALUES(?,'Crust','2 c. flour','Mix.')", pie)
         Submit("Ann Lee" & vbCrLf & "Cy Young", "Bob Ray")
         Dim book As String = File.ReadAllText("deliver.bch")
+        Same(":CTL1", Text.Encoding.ASCII.GetString(File.ReadAllBytes("deliver.bch"), 0, 5), "the file's first bytes, in the ANSI code page")
         Dim order() As String = {":CTL1 N/C(N) FOLD(N) SORT(Y) RUN(2) FORMAT(1) COUPON(Y) TOC(Y) BKS()", "PRINT( DELIVER )", _
             ":CTL2 BOOK PRICE($12.50) S&H($3.00)", ":NAME  St. Mark's Guild", ":ADDR  1 Main St.", ":ADDR  Springfield", _
             ":T  <CE>Grace <NL>Bless this food.<SIG>Ann Lee", "SOUPS", "BEAN SOUP", ":3  1 lb. beans", ":4  Soak overnight.", "PEA SOUP", _
