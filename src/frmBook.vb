@@ -100,7 +100,8 @@ Public Class frmBook
     Private Sub OpenBook(ByVal id As Integer)
         Try
             Dim cn As New OleDb.OleDbConnection(strConn)
-            Dim cmd As New OleDb.OleDbCommand("SELECT Category,RecipeNotes,TextFiller,Coupon FROM OPPINQ WHERE id=" & id, cn)
+            Dim cmd As New OleDb.OleDbCommand("SELECT Category,RecipeNotes,TextFiller,Coupon FROM OPPINQ WHERE id=?", cn)
+            cmd.Parameters.AddWithValue("id", id)
             cn.Open()
             Dim dr As OleDb.OleDbDataReader = cmd.ExecuteReader()
             While dr.Read()

@@ -48,7 +48,8 @@ Public Class frmFinal
     Private Sub frmFinal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Dim cn As New OleDb.OleDbConnection(strConn)
-            Dim cmd As New OleDb.OleDbCommand("SELECT Typist,ProofReader FROM OPPINQ WHERE id=" & g_bookid, cn)
+            Dim cmd As New OleDb.OleDbCommand("SELECT Typist,ProofReader FROM OPPINQ WHERE id=?", cn)
+            cmd.Parameters.AddWithValue("id", g_bookid)
             cn.Open()
             Dim dr As OleDb.OleDbDataReader = cmd.ExecuteReader()
             While dr.Read()

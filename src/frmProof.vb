@@ -83,7 +83,8 @@ Public Class frmProof
     Friend Function BuildProof() As Boolean
         If File.Exists("proof.txt") Then File.Delete("proof.txt")
         Dim cn As New OleDb.OleDbConnection(strConn)
-        Dim cm As New OleDb.OleDbCommand("SELECT id,CategoryID,Category FROM CusCategory WHERE BookID=" & g_bookid & " ORDER BY CategoryID", cn)
+        Dim cm As New OleDb.OleDbCommand("SELECT id,CategoryID,Category FROM CusCategory WHERE BookID=? ORDER BY CategoryID", cn)
+        cm.Parameters.AddWithValue("BookID", g_bookid)
         cn.Open()
         Dim dr As OleDb.OleDbDataReader = cm.ExecuteReader()
         If Not dr.HasRows Then
@@ -102,7 +103,8 @@ Public Class frmProof
         sw.WriteLine("")
         While dr.Read()
             Dim mycn As New OleDb.OleDbConnection(strConn)
-            Dim mycm As New OleDb.OleDbCommand("SELECT id,Title,Subtitle,Ingredients,Method,Submitter,RecipeNotes,MultiPart FROM CusRecipes WHERE Category=" & dr(0) & " ORDER BY Sequency", mycn)
+            Dim mycm As New OleDb.OleDbCommand("SELECT id,Title,Subtitle,Ingredients,Method,Submitter,RecipeNotes,MultiPart FROM CusRecipes WHERE Category=? ORDER BY Sequency", mycn)
+            mycm.Parameters.AddWithValue("Category", dr(0))
             mycn.Open()
             Dim rd As OleDb.OleDbDataReader = mycm.ExecuteReader()
             While rd.Read()
@@ -112,7 +114,8 @@ Public Class frmProof
                 sw.WriteLine("")
                 If Not rd.IsDBNull(7) AndAlso rd(7) = "Y" Then
                     Dim pcn As New OleDb.OleDbConnection(strConn)
-                    Dim pcm As New OleDb.OleDbCommand("SELECT Subheading,Ingredients,Method FROM CusRecipeTemp WHERE RecipeID=" & rd(0) & " ORDER BY id", pcn)
+                    Dim pcm As New OleDb.OleDbCommand("SELECT Subheading,Ingredients,Method FROM CusRecipeTemp WHERE RecipeID=? ORDER BY id", pcn)
+                    pcm.Parameters.AddWithValue("RecipeID", rd(0))
                     pcn.Open()
                     Dim pr As OleDb.OleDbDataReader = pcm.ExecuteReader()
                     While pr.Read()
