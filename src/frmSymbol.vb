@@ -36,8 +36,10 @@ Public Class frmSymbol
     End Sub
 
     Private Sub frmSymbol_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim files() As String = System.IO.Directory.GetFiles(Application.StartupPath, "FCSYM*.bmp")
+        Array.Sort(files)
         Dim file As String
-        For Each file In System.IO.Directory.GetFiles(Application.StartupPath, "FCSYM*.bmp")
+        For Each file In files
             Dim btn As New Button
             Dim id As String = System.IO.Path.GetFileNameWithoutExtension(file).Substring(5)
             btn.Size = New System.Drawing.Size(72, 64)
