@@ -60,14 +60,20 @@ Public Module SSCE
         Return userWords
     End Function
 
-    Friend Function IsKnown(ByVal word As String) As Boolean
+    ''' <summary>
+    ''' The main dictionary: Debian's en_US Hunspell dictionary, read once.
+    ''' </summary>
+    Private Function MainList() As WordList
         If dictionary Is Nothing Then dictionary = WordList.CreateFromFiles("/usr/share/hunspell/en_US.dic")
-        Return UserList().Contains(word) OrElse dictionary.Check(word)
+        Return dictionary
+    End Function
+
+    Friend Function IsKnown(ByVal word As String) As Boolean
+        Return UserList().Contains(word) OrElse MainList().Check(word)
     End Function
 
     Friend Function Suggestions(ByVal word As String) As String()
-        IsKnown(word)
-        Return New List(Of String)(dictionary.Suggest(word)).ToArray()
+        Return New List(Of String)(MainList().Suggest(word)).ToArray()
     End Function
 
     Friend Sub AddWord(ByVal word As String)
