@@ -1,8 +1,10 @@
 ' Stand-in for the OleDb provider over the Access (Jet) engine, which Mono does not have. It keeps the
 ' names of System.Data.OleDb and only the members the program calls, and hands the work to SQLite
 ' through Mono.Data.Sqlite. Compiled into ShortCut, these classes are bound over System.Data's.
+Imports System.Collections.Generic
 Imports System.Data.Common
 Imports System.IO
+Imports System.Reflection
 Imports Mono.Data.Sqlite
 
 Namespace Global.System.Data.OleDb
@@ -14,6 +16,7 @@ Namespace Global.System.Data.OleDb
     Public Class OleDbConnection
         Implements IDisposable
         Friend Inner As SqliteConnection
+        Private ReadOnly commands As New List(Of SqliteCommand)
 
         ''' <summary>
         ''' Opens the file named by the connection string's Data Source, its \ taken as the path
@@ -40,11 +43,45 @@ Namespace Global.System.Data.OleDb
             End Using
         End Sub
 
+        ''' <summary>
+        ''' Mono.Data.Sqlite frees a connection twice, and crashes, when a statement outlives the
+        ''' connection it was prepared on. So every command lets go of its statements once it has
+        ''' run, and again before its connection closes.
+        ''' </summary>
+        Friend Sub Track(ByVal command As SqliteCommand)
+            If Not commands.Contains(command) Then commands.Add(command)
+        End Sub
+
+        Friend Shared Sub Release(ByVal command As SqliteCommand)
+            GetType(SqliteCommand).GetMethod("ClearCommands", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(command, Nothing)
+        End Sub
+
+        ''' <summary>
+        ''' Does the work on the open connection, opening and closing it around the work when it is
+        ''' closed, as an adapter does.
+        ''' </summary>
+        Friend Function Run(Of T)(ByVal work As Func(Of T)) As T
+            Dim wasClosed As Boolean = Inner.State = ConnectionState.Closed
+            If wasClosed Then Open()
+            Try
+                Return work()
+            Finally
+                For Each command As SqliteCommand In commands
+                    Release(command)
+                Next
+                If wasClosed Then Close()
+            End Try
+        End Function
+
         Public Sub Close()
+            For Each command As SqliteCommand In commands
+                Release(command)
+            Next
             Inner.Close()
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
+            Close()
             Inner.Dispose()
         End Sub
     End Class
@@ -92,35 +129,54 @@ Namespace Global.System.Data.OleDb
 
     Public Class OleDbCommand
         Friend Inner As SqliteCommand
+        Friend Connection As OleDbConnection
         Public ReadOnly Parameters As OleDbParameterCollection
 
         Public Sub New(ByVal sql As String, ByVal connection As OleDbConnection)
-            Me.New(New SqliteCommand(sql, connection.Inner))
+            Inner = New SqliteCommand(sql, connection.Inner)
+            Me.Connection = connection
+            connection.Track(Inner)
+            Parameters = New OleDbParameterCollection(Inner)
         End Sub
 
-        Friend Sub New(ByVal inner As SqliteCommand)
+        ''' <summary>
+        ''' The command for one that SQLite's adapter made.
+        ''' </summary>
+        Friend Sub New(ByVal connection As OleDbConnection, ByVal inner As SqliteCommand)
             Me.Inner = inner
+            Me.Connection = connection
+            connection.Track(inner)
             Parameters = New OleDbParameterCollection(inner)
         End Sub
 
         Public Function ExecuteScalar() As Object
-            Return Inner.ExecuteScalar()
+            Try
+                Return Inner.ExecuteScalar()
+            Finally
+                OleDbConnection.Release(Inner)
+            End Try
         End Function
 
         Public Function ExecuteNonQuery() As Integer
-            Return Inner.ExecuteNonQuery()
+            Try
+                Return Inner.ExecuteNonQuery()
+            Finally
+                OleDbConnection.Release(Inner)
+            End Try
         End Function
 
         Public Function ExecuteReader() As OleDbDataReader
-            Return New OleDbDataReader(Inner.ExecuteReader())
+            Return New OleDbDataReader(Inner.ExecuteReader(), Inner)
         End Function
     End Class
 
     Public Class OleDbDataReader
         Private ReadOnly reader As SqliteDataReader
+        Private ReadOnly command As SqliteCommand
 
-        Friend Sub New(ByVal reader As SqliteDataReader)
+        Friend Sub New(ByVal reader As SqliteDataReader, ByVal command As SqliteCommand)
             Me.reader = reader
+            Me.command = command
         End Sub
 
         Public Function Read() As Boolean
@@ -153,19 +209,22 @@ Namespace Global.System.Data.OleDb
 
         Public Sub Close()
             reader.Close()
+            OleDbConnection.Release(command)
         End Sub
     End Class
 
     Public Class OleDbDataAdapter
         Friend Inner As SqliteDataAdapter
+        Friend Connection As OleDbConnection
 
         Public Sub New(ByVal selectCommand As OleDbCommand)
             Inner = New SqliteDataAdapter(selectCommand.Inner)
+            Connection = selectCommand.Connection
         End Sub
 
         Public Property UpdateCommand() As OleDbCommand
             Get
-                Return New OleDbCommand(Inner.UpdateCommand)
+                Return New OleDbCommand(Connection, Inner.UpdateCommand)
             End Get
             Set(ByVal command As OleDbCommand)
                 Inner.UpdateCommand = command.Inner
@@ -173,40 +232,40 @@ Namespace Global.System.Data.OleDb
         End Property
 
         Public Function Fill(ByVal dataSet As DataSet, ByVal tableName As String) As Integer
-            Return Inner.Fill(dataSet, tableName)
+            Return Connection.Run(Function() Inner.Fill(dataSet, tableName))
         End Function
 
         Public Function Fill(ByVal table As DataTable) As Integer
-            Return Inner.Fill(table)
+            Return Connection.Run(Function() Inner.Fill(table))
         End Function
 
         ''' <summary>
         ''' While a command builder is attached, added and deleted rows are inserted and deleted too.
         ''' </summary>
         Public Function Update(ByVal table As DataTable) As Integer
-            Dim connection As SqliteConnection = Inner.SelectCommand.Connection
-            Dim wasClosed As Boolean = connection.State = ConnectionState.Closed
-            If wasClosed Then
-                connection.Open()
-                OleDbConnection.EnforceKeys(connection)
-            End If
-            Try
-                Return Inner.Update(table)
-            Finally
-                If wasClosed Then connection.Close()
-            End Try
+            Return Connection.Run(Function() Inner.Update(table))
         End Function
     End Class
 
+    ''' <summary>
+    ''' The commands it makes for the adapter (update, insert, delete) are made at once, so that
+    ''' their connection lets go of their statements too.
+    ''' </summary>
     Public Class OleDbCommandBuilder
         Private ReadOnly builder As SqliteCommandBuilder
+        Private ReadOnly connection As OleDbConnection
 
         Public Sub New(ByVal adapter As OleDbDataAdapter)
             builder = New SqliteCommandBuilder(adapter.Inner)
+            connection = adapter.Connection
         End Sub
 
         Public Function GetUpdateCommand() As OleDbCommand
-            Return New OleDbCommand(builder.GetUpdateCommand())
+            Return connection.Run(Function()
+                                      connection.Track(builder.GetInsertCommand())
+                                      connection.Track(builder.GetDeleteCommand())
+                                      Return New OleDbCommand(connection, builder.GetUpdateCommand())
+                                  End Function)
         End Function
     End Class
 

@@ -114,9 +114,15 @@ Public Module Harness
     End Function
 
     Public Function ExecOn(ByVal fileName As String, ByVal sql As String, ByVal ParamArray values() As Object) As Integer
+        ' Each command is disposed before its connection: Mono.Data.Sqlite crashes on a statement
+        ' that outlives its connection.
         Using cn As SqliteConnection = Connect(fileName)
-            Command(cn, sql, values).ExecuteNonQuery()
-            Return CInt(New SqliteCommand("SELECT last_insert_rowid()", cn).ExecuteScalar())
+            Using cmd As SqliteCommand = Command(cn, sql, values)
+                cmd.ExecuteNonQuery()
+            End Using
+            Using cmd As New SqliteCommand("SELECT last_insert_rowid()", cn)
+                Return CInt(cmd.ExecuteScalar())
+            End Using
         End Using
     End Function
 
@@ -126,10 +132,12 @@ Public Module Harness
     Public Function Query(ByVal sql As String, ByVal ParamArray values() As Object) As String
         Dim found As New List(Of String)
         Using cn As SqliteConnection = Connect(Nothing)
-            Using dr As SqliteDataReader = Command(cn, sql, values).ExecuteReader()
-                While dr.Read()
-                    found.Add(Convert.ToString(dr.GetValue(0)))
-                End While
+            Using cmd As SqliteCommand = Command(cn, sql, values)
+                Using dr As SqliteDataReader = cmd.ExecuteReader()
+                    While dr.Read()
+                        found.Add(Convert.ToString(dr.GetValue(0)))
+                    End While
+                End Using
             End Using
         End Using
         Return String.Join("|", found.ToArray())
