@@ -29,16 +29,12 @@ Namespace Global.System.Data.OleDb
             Inner = New SqliteConnection("Data Source=" & file & ";FailIfMissing=True;Journal Mode=Wal")
         End Sub
 
-        Public Sub Open()
-            Inner.Open()
-            EnforceKeys(Inner)
-        End Sub
-
         ''' <summary>
         ''' Foreign keys are enforced on every opening, as the schema's cascades need.
         ''' </summary>
-        Friend Shared Sub EnforceKeys(ByVal connection As SqliteConnection)
-            Using pragma As New SqliteCommand("PRAGMA foreign_keys=ON", connection)
+        Public Sub Open()
+            Inner.Open()
+            Using pragma As New SqliteCommand("PRAGMA foreign_keys=ON", Inner)
                 pragma.ExecuteNonQuery()
             End Using
         End Sub
@@ -66,17 +62,18 @@ Namespace Global.System.Data.OleDb
             Try
                 Return work()
             Finally
-                For Each command As SqliteCommand In commands
-                    Release(command)
-                Next
-                If wasClosed Then Close()
+                If wasClosed Then Close() Else ReleaseAll()
             End Try
         End Function
 
-        Public Sub Close()
+        Private Sub ReleaseAll()
             For Each command As SqliteCommand In commands
                 Release(command)
             Next
+        End Sub
+
+        Public Sub Close()
+            ReleaseAll()
             Inner.Close()
         End Sub
 
