@@ -12,9 +12,14 @@ fi
 # The Windows ANSI code page (1252), which Encoding.Default means to the program, comes with a
 # Latin-1 locale.
 locale -a | grep -qi '^en_US.iso88591$' || localedef -i en_US -f ISO-8859-1 en_US.ISO-8859-1
-pgrep -x cupsd >/dev/null || cupsd
-for i in $(seq 20); do lpstat -r >/dev/null 2>&1 && break; sleep 0.5; done
-if ! lpstat -p PDF >/dev/null 2>&1; then
-  lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd
-fi
-lpadmin -d PDF
+# A cupsd that is still shutting down may answer once and then drop the connection: try again until the queue is
+# the default, starting cupsd whenever none runs.
+for i in $(seq 60); do
+  pgrep -x cupsd >/dev/null || cupsd || true
+  if lpstat -r >/dev/null 2>&1 && { lpstat -p PDF >/dev/null 2>&1 ||
+      lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd; } && lpadmin -d PDF; then
+    break
+  fi
+  sleep 0.5
+done
+lpstat -d | grep -q 'PDF$'
