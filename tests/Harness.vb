@@ -153,6 +153,17 @@ Public Module Harness
         End If
     End Sub
 
+    ''' <summary>
+    ''' Each line appears in the text, and after the one before it.
+    ''' </summary>
+    Public Sub InOrder(ByVal text As String, ByVal lines() As String)
+        Dim at As Integer = 0
+        For Each line As String In lines
+            Check(text.IndexOf(line, at) >= 0, line & " in its place: " & text)
+            at = text.IndexOf(line, at)
+        Next
+    End Sub
+
     Public Function OpenForms() As List(Of Form)
         Dim forms As New List(Of Form)
         For Each f As Form In Application.OpenForms

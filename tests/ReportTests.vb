@@ -81,11 +81,7 @@ Public Module ReportTests
         Dim text As String = File.ReadAllText("proof.txt")
         Dim order() As String = {"Section: A - Soups", "BEAN SOUP", "1 lb. beans", "Soak overnight.", "PEA SOUP", _
                                  "Section: B - Desserts", "APPLE PIE", "( Serves 8 )", "Crust", "2 c. flour", "Filling", "6 apples", "Slice.", "Ann Lee"}
-        Dim at As Integer = 0
-        For Each line As String In order
-            Check(text.IndexOf(line, at) >= 0, line & " in its place: " & text)
-            at = text.IndexOf(line, at)
-        Next
+        InOrder(text, order)
         Check(PrintedText().Contains("APPLE PIE"), "the proof printed")
         Click(proof, "EXIT")
         Shown(Of frmStart)()

@@ -37,11 +37,7 @@ Public Module SubmitTests
             ":CTL2 BOOK PRICE($12.50) S&H($3.00)", ":NAME  St. Mark's Guild", ":ADDR  1 Main St.", ":ADDR  Springfield", _
             ":T  <CE>Grace <NL>Bless this food.<SIG>Ann Lee", "SOUPS", "BEAN SOUP", ":3  1 lb. beans", ":4  Soak overnight.", "PEA SOUP", _
             "DESSERTS", "APPLE PIE", "(Serves 8)", ":6  Crust", ":3  2 c. flour", ":4  Mix.", ":6  Filling", ":3  6 apples", ":5"}
-        Dim at As Integer = 0
-        For Each line As String In order
-            Check(book.IndexOf(line, at) >= 0, line & " in its place: " & book)
-            at = book.IndexOf(line, at)
-        Next
+        InOrder(book, order)
         Same(1, Text.RegularExpressions.Regex.Matches(book, ":6  Crust").Count, "the repeated part is gone")
         Check(File.Exists("C:/Temp/deliver.bch"), "the copy in C:\Temp")
         Dim summary As String = File.ReadAllText("summary.txt")
