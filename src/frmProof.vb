@@ -186,6 +186,7 @@ Public Class frmProof
         Dim YPosition As Integer = 60
         Dim ft As New Font("Arial", 12, FontStyle.Regular)
         Dim nLineH As Integer = ft.GetHeight(e.Graphics)
+        FitPage(e.Graphics)
         While count < 51 AndAlso srProof.Peek <> -1
             e.Graphics.DrawString(srProof.ReadLine, ft, Brushes.Black, 100, YPosition)
             YPosition += nLineH

@@ -122,6 +122,7 @@ Partial Public Class frmRecipe
         Dim str As String
         Dim myFont As New Font("Arial", 12, FontStyle.Regular)
         Dim size As Integer = myFont.GetHeight(e.Graphics)
+        FitPage(e.Graphics)
         count = 0
         index = 60
         ' A page ends after 51 lines or when the file runs out. srTally is shared across PrintPage
@@ -297,6 +298,7 @@ Partial Public Class frmRecipe
         ' The font height is rounded to whole pixels. Lines start 60 pixels down and step by that
         ' height, so with a 19-pixel height the 51st line sits at y = 60 + 50 × 19 = 1010.
         Dim size As Integer = myFont.GetHeight(e.Graphics)
+        FitPage(e.Graphics)
         count = 0
         index = 60
         ' pageNum is set back to 0 before each print, so page numbers restart for every print job.

@@ -404,6 +404,7 @@ Partial Public Class frmRecipe
         ' advances by a whole number of units. With a height of 19, the 51st line starts at 60 +
         ' 50 * 19 = 1010.
         Dim lineHeight As Integer = textFont.GetHeight(e.Graphics)
+        FitPage(e.Graphics)
 
         Dim line As String
 

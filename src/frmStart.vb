@@ -494,6 +494,7 @@ Public Class frmStart
         YPosition = 60
         ft = New Font("Arial", 12, FontStyle.Regular)
         nLineH = ft.GetHeight(e.Graphics)
+        FitPage(e.Graphics)
 
 
         ' The page ends after 51 lines or when the reader runs out. srSummary keeps its position
