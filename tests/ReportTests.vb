@@ -27,7 +27,7 @@ Public Module ReportTests
         Click(recipe, "Print")
         Dim printed As String = PrintedText()
         Check(printed.Contains("TALLY REPORT") AndAlso printed.Contains("B - Desserts"), "the tally printed: " & printed)
-        Check(System.Text.RegularExpressions.Regex.IsMatch(printed, "TOTAL\s+3"), "the total printed")
+        Check(Text.RegularExpressions.Regex.IsMatch(printed, "TOTAL\s+3"), "the total printed")
     End Sub
 
     Public Sub TitleReportPrinted()
@@ -85,11 +85,12 @@ Public Module ReportTests
         Dim order() As String = {"Section: A - Soups", "BEAN SOUP", "1 lb. beans", "Soak overnight.", "PEA SOUP", _
                                  "Section: B - Desserts", "APPLE PIE", "( Serves 8 )", "Crust", "2 c. flour", "Filling", "6 apples", "Slice.", "Ann Lee"}
         InOrder(text, order)
+        Dim proofLines() As String = File.ReadAllLines("proof.txt")
+        Check(proofLines.Length > 51, "the proof runs past a page")
         Dim lines As New List(Of String)
-        For Each line As String In File.ReadAllLines("proof.txt")
+        For Each line As String In proofLines
             If line.Trim() <> "" Then lines.Add(System.Text.RegularExpressions.Regex.Replace(line.Trim(), " +", " "))
         Next
-        Check(File.ReadAllLines("proof.txt").Length > 51, "the proof runs past a page")
         ' Every line lands on a page, whole and in order.
         InOrder(System.Text.RegularExpressions.Regex.Replace(PrintedText(), " +", " "), lines.ToArray())
         Click(proof, "EXIT")
