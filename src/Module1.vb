@@ -122,8 +122,9 @@ Module Module1
                 ' A single word longer than the limit is cut into pieces of that many characters,
                 ' each on its own line.
                 If First > length Then
-                    ret += vbCrLf + st.Substring(0, length) + " "
-                    st = st.Substring(length + 1)
+                    ret += LineIs + vbCrLf + st.Substring(0, length) + " "
+                    LineIs = ""
+                    st = st.Substring(length)
                 Else
                     ' Flushes the current line and retries the same word on an empty line. An
                     ' empty line always either fits the word or cuts it, so the loop always
@@ -626,8 +627,8 @@ Module Module1
                                         ReDim Preserve ingredients(i)
 
                                         id(i) = tempreader(0)
-                                        subheading(i) = tempreader(1)
-                                        ingredients(i) = tempreader(2)
+                                        subheading(i) = tempreader(1).ToString()
+                                        ingredients(i) = tempreader(2).ToString()
 
                                         i = i + 1
                                     End While

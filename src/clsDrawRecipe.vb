@@ -48,16 +48,30 @@ Public Class clsDrawRecipe
                             ).GetManifestResourceStream("ShortCut." & FontResource(i))
             Dim fontdata(stmFont.Length) As Byte
             stmFont.Read(fontdata, 0, Int(CInt(stmFont.Length)))
+            stmFont.Close()
             Dim nFont As System.IntPtr = System.Runtime.InteropServices.Marshal.AllocHGlobal(
                                         System.Runtime.InteropServices.Marshal.SizeOf(GetType(Byte)) * fontdata.Length)
             System.Runtime.InteropServices.Marshal.Copy(fontdata, 0, nFont, fontdata.Length)
             fCollection.AddMemoryFont(nFont, fontdata.Length)
             Dim nFontX As Integer = 1
             AddFontMemResourceEx(nFont, fontdata.Length, 0, nFontX)
-            System.Runtime.InteropServices.Marshal.FreeHGlobal(nFont)
+            fontMemory.Add(nFont)
         Next
         Return fCollection
     End Function
+
+    ''' <summary>
+    ''' The collection draws from the memory its fonts were added from, so that memory is freed
+    ''' only with this object.
+    ''' </summary>
+    Private fontMemory As New ArrayList
+
+    Protected Overrides Sub Finalize()
+        For Each nFont As IntPtr In fontMemory
+            System.Runtime.InteropServices.Marshal.FreeHGlobal(nFont)
+        Next
+        MyBase.Finalize()
+    End Sub
 
     ''' <summary>
     ''' The draw methods index Families(0) and Families(1), so these resources must produce at
@@ -109,7 +123,8 @@ Public Class clsDrawRecipe
             strSymbol = ""
         End If
 
-        g.DrawLine(New Pen(Color.Black, 1.5), New Point(left, top), New Point(right, top))
+        Dim rule As New Pen(Color.Black, 1.5)
+        g.DrawLine(rule, New Point(left, top), New Point(right, top))
         ' DrawTitle resets currentY, so every page layout starts from the top rule.
         currentY = top + 2
 
@@ -121,7 +136,9 @@ Public Class clsDrawRecipe
 
         If strSymbol <> "" AndAlso System.IO.File.Exists(strSymbol) Then
 
-            g.DrawImage(New Bitmap(strSymbol), left, currentY, 14, 14)
+            Dim symbol As New Bitmap(strSymbol)
+            g.DrawImage(symbol, left, currentY, 14, 14)
+            symbol.Dispose()
             layout = New RectangleF(left + 18, top, actual.Width, actual.Height)
         Else
             layout = New RectangleF(left + 18, top, actual.Width, actual.Height)
@@ -133,7 +150,8 @@ Public Class clsDrawRecipe
         ' under the title is drawn 4 points up into the measured height.
         currentY = currentY + actual.Height
         currentY = currentY - 4
-        g.DrawLine(New Pen(Color.Black, 1.5), New Point(left, currentY), New Point(right, currentY))
+        g.DrawLine(rule, New Point(left, currentY), New Point(right, currentY))
+        rule.Dispose()
         font.Dispose()
     End Sub
 
@@ -382,6 +400,7 @@ Public Class clsDrawRecipe
                 layout = New RectangleF(left, currentY, lineWidth, pageBottom - currentY)
                 g.DrawString(temp, lineFont, Brushes.Black, layout, format)
                 DrawContinue(g)
+                lineFont.Dispose()
                 Exit Sub
             Else
                 layout = New RectangleF(left, currentY, lineWidth, actualSize.Height)
@@ -444,6 +463,7 @@ Public Class clsDrawRecipe
             If (currentY + actualSize.Height) > pageBottom Then
                 g.DrawString(temp, lineFont, Brushes.Black, New RectangleF(left, currentY, lineWidth, pageBottom - currentY), format)
                 DrawContinue(g)
+                lineFont.Dispose()
                 Exit Sub
             Else
                 g.DrawString(temp, lineFont, Brushes.Black, New RectangleF(left, currentY, lineWidth, actualSize.Height), format)

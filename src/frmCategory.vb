@@ -158,7 +158,7 @@ Public Class frmCategory
         Dim dataView As DataView = ds.Tables(0).DefaultView
         dataView.AllowDelete = False
         dataView.AllowNew = False
-        If category = "FCB" Then
+        If category = "FCD" Then
             dataView.AllowEdit = False
         Else
             dataView.AllowEdit = True
@@ -311,6 +311,7 @@ Public Class frmCategory
                             Case "CBD"
                                 rbCBD.Checked = True
                         End Select
+                        Windows.Forms.Cursor.Current = wc
                         Exit Sub
                     End If
                 ElseIf category = "" Then
@@ -405,6 +406,7 @@ Public Class frmCategory
                             Case "CBD"
                                 rbCBD.Checked = True
                         End Select
+                        Windows.Forms.Cursor.Current = wc
                         Exit Sub
                     End If
                 End If
@@ -441,6 +443,7 @@ Public Class frmCategory
                                 Case "CBD"
                                     rbCBD.Checked = True
                             End Select
+                            Windows.Forms.Cursor.Current = wc
                             Exit Sub
                         End If
                     Else
@@ -777,6 +780,7 @@ Public Class frmCategory
                 "Are you sure that you want to do that?", "Clear Recipe", MessageBoxButtons.YesNo, MessageBoxIcon.Error, _
                 MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
             If msg = DialogResult.No Then
+                Windows.Forms.Cursor.Current = wc
                 Exit Sub
             End If
             Dim cmd As OleDb.OleDbCommand
@@ -839,6 +843,8 @@ Public Class frmCategory
                     cmd.ExecuteNonQuery()
                     cn.Close()
                 Else
+                    cbFiller.Checked = True
+                    Windows.Forms.Cursor.Current = wc
                     Exit Sub
                 End If
             End If
@@ -893,6 +899,7 @@ Public Class frmCategory
                 frm.Width = pf.DisplayRectangle.Width - 8
                 frm.Height = pf.DisplayRectangle.Height - 8
                 frm.Show()
+                Me.Close()
             End If
         Catch
             errHandle()
@@ -936,6 +943,6 @@ Public Class frmCategory
         Catch
             errHandle()
         End Try
-        Windows.Forms.Cursor.Current = Cursors.WaitCursor
+        Windows.Forms.Cursor.Current = Cursors.Default
     End Sub
 End Class

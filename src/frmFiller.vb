@@ -160,13 +160,12 @@ Partial Public Class frmFiller
 
     Private Sub PreFiller()
         ' Moving back from an all-empty filler deletes it. If it was the last row, DeleteFiller
-        ' steps rowID back; otherwise rowID now points at the row that followed it.
+        ' steps rowID back; otherwise rowID now points at the row that followed it. If it was the
+        ' only row, rowID is -1 and BindingFiller starts a fresh blank filler.
         If txtTitle.Text = "" AndAlso txtContent.Text = "" AndAlso txtAuthor.Text = "" Then
             DeleteFiller()
-            If rowID >= 0 Then
-                BindingFiller(rowID)
-                txtTitle.Focus()
-            End If
+            BindingFiller(rowID)
+            txtTitle.Focus()
         ElseIf txtContent.Text = "" Then
             MessageBox.Show("Missing Content")
             txtContent.Focus()
@@ -277,6 +276,7 @@ Partial Public Class frmFiller
                 SCT.ShowDialog()
             End If
             txtTitle.HideSelection = True
+            SCT.Dispose()
 
             txtContent.HideSelection = False
             SCT = New SpellingDialogForm
@@ -284,6 +284,7 @@ Partial Public Class frmFiller
                 SCT.ShowDialog()
             End If
             txtContent.HideSelection = True
+            SCT.Dispose()
 
             txtAuthor.HideSelection = False
             SCT = New SpellingDialogForm

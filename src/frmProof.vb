@@ -192,7 +192,8 @@ Public Class frmProof
             YPosition += nLineH
             count += 1
         End While
-        e.HasMorePages = (count = 51)
+        e.HasMorePages = (count = 51 AndAlso srProof.Peek <> -1)
+        ft.Dispose()
     End Sub
 
 End Class

@@ -214,28 +214,32 @@ Partial Public Class frmRecipe
     End Sub
 
     Private Sub txtDelRecipe_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtDelRecipe.KeyDown
-        If txtDelRecipe.Text <> "" Then
-            If e.KeyCode = Keys.Enter Then
-                Dim RecNum As Integer = Integer.Parse(txtDelRecipe.Text)
-                ' Accepts only 1..count of the listed titles, matching the numbers shown in
-                ' listRecipe.
-                If RecNum <= 0 OrElse RecNum > listRecipe.Items.Count Then
-                    MessageBox.Show(CStr(RecNum) & " is a invalid number!")
-                Else
-                    Dim cWait As Cursor = Cursor.Current
-                    Cursor.Current = Cursors.WaitCursor
-                    Try
-                        Dim myList As myList = CType(listRecipe.Items.Item(RecNum - 1), myList)
-                        deleteRecipe(myList.ItemData)
-                    Catch
-                        errHandle()
-                    End Try
-                    Cursor.Current = cWait
+        Try
+            If txtDelRecipe.Text <> "" Then
+                If e.KeyCode = Keys.Enter Then
+                    Dim RecNum As Integer = Integer.Parse(txtDelRecipe.Text)
+                    ' Accepts only 1..count of the listed titles, matching the numbers shown in
+                    ' listRecipe.
+                    If RecNum <= 0 OrElse RecNum > listRecipe.Items.Count Then
+                        MessageBox.Show(CStr(RecNum) & " is a invalid number!")
+                    Else
+                        Dim cWait As Cursor = Cursor.Current
+                        Cursor.Current = Cursors.WaitCursor
+                        Try
+                            Dim myList As myList = CType(listRecipe.Items.Item(RecNum - 1), myList)
+                            deleteRecipe(myList.ItemData)
+                        Catch
+                            errHandle()
+                        End Try
+                        Cursor.Current = cWait
+                    End If
+                    txtDelRecipe.Text = ""
+                    txtDelRecipe.Focus()
                 End If
-                txtDelRecipe.Text = ""
-                txtDelRecipe.Focus()
             End If
-        End If
+        Catch
+            errHandle()
+        End Try
     End Sub
 
     Private Sub txtMoveRecipe_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMoveRecipe.TextChanged
@@ -353,8 +357,9 @@ Partial Public Class frmRecipe
             If txtToSection.Text <> "" Then
                 ' Asc takes the first character of the trimmed text. Text that is only spaces
                 ' trims to empty, Asc raises, and errHandle takes it.
+                ' The Text Filler entry is no section, so it takes no letter here.
                 Dim idx As Integer = Asc(txtToSection.Text.ToUpper.Trim)
-                If idx < 65 OrElse idx > listSection.Items.Count + 64 Then
+                If idx < 65 OrElse idx > listSection.Items.Count + IIf(g_TextFiller = "Y", 63, 64) Then
                     MessageBox.Show("Invalid section letter.")
                     txtToSection.Text = ""
                     txtToSection.Focus()
@@ -375,9 +380,9 @@ Partial Public Class frmRecipe
                     Dim SecNum As Integer
                     Dim Temp As Integer = Asc(txtToSection.Text.ToUpper.Trim)
                     ' With the Text Filler entry at index 0, letter A (65) maps to index 1, the
-                    ' first real section. Without it, A maps to index 0. The letter check in
-                    ' txtToSection_TextChanged and the letter keys on listSection count the filler
-                    ' entry as A.
+                    ' first real section. Without it, A maps to index 0. The letter keys on
+                    ' listSection count the filler entry as A; the letter check in
+                    ' txtToSection_TextChanged does not.
                     Dim SecNumP As Integer = IIf(g_TextFiller = "Y", Temp - 64, Temp - 65)
                     Dim myListR As myList = CType(listRecipe.Items.Item(RecNum), myList)
                     Dim myListS As myList = CType(listSection.Items.Item(SecNumP), myList)

@@ -77,6 +77,7 @@ Partial Public Class frmRecipe
 
                 dr.Close()
                 dr = Nothing
+                cn.Close()
                 cn = Nothing
 
                 sw.WriteLine("")
@@ -93,6 +94,8 @@ Partial Public Class frmRecipe
 
             Else
                 MessageBox.Show("No record fund!")
+                dr.Close()
+                cn.Close()
                 Exit Try
             End If
 
@@ -135,11 +138,12 @@ Partial Public Class frmRecipe
             index += size
             count += 1
         Loop
-        If count < numRecords Then
+        If count < numRecords OrElse srTally.Peek() = -1 Then
             e.HasMorePages = False
         Else
             e.HasMorePages = True
         End If
+        myFont.Dispose()
     End Sub
 #End Region
 
@@ -260,6 +264,7 @@ Partial Public Class frmRecipe
 
                 dr.Close()
                 dr = Nothing
+                cn.Close()
                 cn = Nothing
 
                 sw.WriteLine("")
@@ -340,11 +345,12 @@ Partial Public Class frmRecipe
             index += size
             count += 1
         Loop
-        If count < numRecords Then
+        If count < numRecords OrElse srTitle.Peek() = -1 Then
             e.HasMorePages = False
         Else
             e.HasMorePages = True
         End If
+        myFont.Dispose()
     End Sub
 #End Region
 

@@ -95,6 +95,7 @@ Partial Public Class frmRecipe
                     daMultipart.Update(insert)
                 End If
                 insert.Dispose()
+                LoadMultiPart(tbRecipe.Rows(rowID).Item("id"))
             End If
         Else
             ' save current part
@@ -240,9 +241,9 @@ Partial Public Class frmRecipe
         For i As Integer = 0 To tbMultipart.Rows.Count - 1
             ' These lowercase names still resolve, because DataTable column lookup falls back to a
             ' case-insensitive match.
-            If tbMultipart.Rows(i).Item("subheading") = subheading AndAlso _
-            tbMultipart.Rows(i).Item("ingredients") = ingredients AndAlso _
-            tbMultipart.Rows(i).Item("method") = method Then
+            If tbMultipart.Rows(i).Item("subheading").ToString() = subheading AndAlso _
+            tbMultipart.Rows(i).Item("ingredients").ToString() = ingredients AndAlso _
+            tbMultipart.Rows(i).Item("method").ToString() = method Then
                 duplicate = True
                 Exit For
             End If

@@ -397,6 +397,7 @@ Partial Public Class frmRecipe
                     tbRecipe.Rows(rowID)("RecipeNotes") = txtNotes.Text
                     tbRecipe.Rows(rowID)("Submitter") = txtSubmitter.Text
                     tbRecipe.Rows(rowID)("MultiPart") = "N"
+                    ClearMultipart(tbRecipe.Rows(rowID)("id"))
 
                 End If
                 ' One Update call sends the recipe row for both the single-part and the multi-part
@@ -455,6 +456,7 @@ Partial Public Class frmRecipe
                     tbRecipe.Rows(rowID)("Subtitle") = txtSubtitle.Text
                     tbRecipe.Rows(rowID)("RecipeNotes") = txtNotes.Text
                     tbRecipe.Rows(rowID)("Submitter") = txtSubmitter.Text
+                    tbRecipe.Rows(rowID)("MultiPart") = "Y"
                     BindingContext.Item(tbRecipe).EndCurrentEdit()
                     Dim chgRd As New DataTable()
                     chgRd = tbRecipe.GetChanges()
@@ -471,6 +473,7 @@ Partial Public Class frmRecipe
                     tbRecipe.Rows(rowID)("Method") = txtMethod.Text
                     tbRecipe.Rows(rowID)("RecipeNotes") = txtNotes.Text
                     tbRecipe.Rows(rowID)("Submitter") = txtSubmitter.Text
+                    tbRecipe.Rows(rowID)("MultiPart") = "N"
                     BindingContext.Item(tbRecipe).EndCurrentEdit()
                     Dim chgRc2 As New DataTable()
                     chgRc2 = tbRecipe.GetChanges()
@@ -479,6 +482,7 @@ Partial Public Class frmRecipe
                         daRecipe.Update(chgRc2)
                     End If
                     chgRc2.Dispose()
+                    ClearMultipart(tbRecipe.Rows(rowID)("id"))
                 End If
             End If
 

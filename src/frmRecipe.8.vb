@@ -392,7 +392,7 @@ Partial Public Class frmRecipe
 
     ''' <summary>
     ''' Prints up to 51 lines per page in 12-point Arial, starting 60 units from the top and 100
-    ''' from the left (60 + 40). HasMorePages is True only when a page was filled.
+    ''' from the left (60 + 40). HasMorePages is True only when a page was filled and lines remain.
     ''' </summary>
     Private Sub PrintRecipe(ByVal sender As Object, ByVal e As PrintPageEventArgs)
         Dim maxLinesPerPage As Integer = 51
@@ -422,13 +422,14 @@ Partial Public Class frmRecipe
 
         Loop
 
-        If counter < maxLinesPerPage Then
+        If counter < maxLinesPerPage OrElse srRecipe.Peek() = -1 Then
             ' this is the only or last page
             e.HasMorePages = False
         Else
             ' There are more pages
             e.HasMorePages = True
         End If
+        textFont.Dispose()
 
     End Sub
 
@@ -524,7 +525,7 @@ Partial Public Class frmRecipe
                             stmWrite.WriteLine("")
                         End If
                     Else
-                        If tbMultipart.Rows(u).Item("Subheading") <> "" Then
+                        If tbMultipart.Rows(u).Item("Subheading").ToString() <> "" Then
                             stmWrite.WriteLine(tbMultipart.Rows(u).Item("Subheading"))
                         End If
                         stmWrite.WriteLine("")
@@ -619,7 +620,7 @@ Partial Public Class frmRecipe
                             stmWrite.WriteLine(sourceNF(noteLine).Trim)
                         Next
                     Else
-                        stmWrite.WriteLine(sourcen(noteIdx).TrimEnd)
+                        stmWrite.WriteLine(sourcen(noteIdx).Trim)
                     End If
 
                 Next
@@ -633,7 +634,7 @@ Partial Public Class frmRecipe
                     ' Stops after two lines, matching the two-submitter limit in
                     ' txtSubmitter_Leave.
                     If subIdx = 2 Then Exit For
-                    stmWrite.WriteLine(aSubTemp(subIdx))
+                    stmWrite.WriteLine(aSubTemp(subIdx).Trim)
                 Next
                 stmWrite.WriteLine("")
             End If

@@ -46,7 +46,7 @@ Partial Public Class frmRecipe
                         count += 1
                     End If
                 Else
-                    If tbMultipart.Rows(i).Item("Subheading") <> "" Then
+                    If tbMultipart.Rows(i).Item("Subheading").ToString() <> "" Then
                         ReDim Preserve strRecipeBody(count)
                         strRecipeBody(count) = ":6    " & tbMultipart.Rows(i).Item("Subheading")
                         count += 1

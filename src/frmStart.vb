@@ -175,6 +175,8 @@ Public Class frmStart
                 strMsg3 = "You must set up your section titles before entering recipes!"
                 MessageBox.Show(strMsg3)
             End If
+            objDataReader.Close()
+            objConnection.Close()
 
             Cursor.Current = currentCursor
 
@@ -295,9 +297,10 @@ Public Class frmStart
             Dim objDataReader As OleDb.OleDbDataReader
             Dim strSQL, strSQL2 As String
 
-            strSQL = "SELECT COUNT(id) FROM CusRecipes"
+            strSQL = "SELECT COUNT(CusRecipes.id) FROM CusRecipes INNER JOIN CusCategory ON CusRecipes.Category = CusCategory.id WHERE CusCategory.BookID=?"
             objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
             objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
+            objCommand.Parameters.AddWithValue("BookID", g_bookid)
             objConnection.Open()
             total = objCommand.ExecuteScalar()
             objConnection.Close()
@@ -305,10 +308,12 @@ Public Class frmStart
             ' get info from database
             strSQL = "SELECT CusCategory.CategoryID, CusCategory.Category, Count(CusRecipes.id) AS CountOfid " & _
                      "FROM CusCategory LEFT JOIN CusRecipes ON CusCategory.id = CusRecipes.Category " & _
+                     "WHERE CusCategory.BookID=? " & _
                      "GROUP BY CusCategory.CategoryID, CusCategory.Category " & _
                      "ORDER BY CusCategory.CategoryID;"
 
             objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
+            objCommand.Parameters.AddWithValue("BookID", g_bookid)
 
             objConnection.Open()
 
@@ -337,12 +342,13 @@ Public Class frmStart
                 sw.WriteLine("These recipes have been typed and proofed by:")
                 sw.WriteLine("")
 
-                Dim Typist() As String
-                Dim proofReader() As String
+                Dim Typist() As String = {}
+                Dim proofReader() As String = {}
 
                 objConn2 = New OleDb.OleDbConnection(strConn)
-                strSQL2 = "SELECT Typist,ProofReader FROM OPPINQ WHERE id=1"
+                strSQL2 = "SELECT Typist,ProofReader FROM OPPINQ WHERE id=?"
                 objCommand2 = New OleDb.OleDbCommand(strSQL2, objConn2)
+                objCommand2.Parameters.AddWithValue("id", g_bookid)
                 objConn2.Open()
                 Dim dr As OleDb.OleDbDataReader
                 dr = objCommand2.ExecuteReader()
@@ -399,9 +405,10 @@ Public Class frmStart
                         catgText = "UNKNOWN"
                 End Select
 
-                ' This counts every CusCategory row, not only this book's rows.
-                strSQL = "SELECT COUNT(CategoryID) FROM CusCategory"
+                ' This counts the current book's sections.
+                strSQL = "SELECT COUNT(CategoryID) FROM CusCategory WHERE BookID=?"
                 objCommand2 = New OleDb.OleDbCommand(strSQL, objConn2)
+                objCommand2.Parameters.AddWithValue("BookID", g_bookid)
 
                 objConn2.Open()
                 ' A null count is written as 0 dividers.
@@ -450,6 +457,8 @@ Public Class frmStart
             Else
 
                 MessageBox.Show("No record fund!")
+                objDataReader.Close()
+                objConnection.Close()
                 Exit Sub
 
             End If
@@ -509,11 +518,12 @@ Public Class frmStart
             count += 1
         End While
 
-        If count < MAX_PAGELINES Then
+        If count < MAX_PAGELINES OrElse srSummary.Peek = -1 Then
             e.HasMorePages = False
         Else
             e.HasMorePages = True
         End If
+        ft.Dispose()
 
     End Sub
 

@@ -24,6 +24,7 @@ Public Module CategoryTests
              "E Breads, Rolls & Pastries|F Cakes, Cookies & Desserts|G Beverages, Microwave & Miscellaneous", Sections(book), "the sections")
         Same("FCD", Query("SELECT Category FROM OPPINQ"), "the dividers")
         Check(Not setup.plManul.Visible, "fixed titles can't be added to")
+        Check(Not CType(setup.dgDivider.DataSource, DataView).AllowEdit, "fixed titles can't be edited")
     End Sub
 
     Public Sub CustomSectionsAddDeleteAndMove()
@@ -101,7 +102,6 @@ Public Module CategoryTests
         Dialogs(Answer("No"))
         Click(setup.cbFiller)
         Same("1", Query("SELECT COUNT(*) FROM TextFiller"), "fillers kept on No")
-        Click(setup.cbFiller)
         Dialogs(Answer("Yes"))
         Click(setup.cbFiller)
         Same("0", Query("SELECT COUNT(*) FROM TextFiller"), "fillers after Yes")
@@ -135,6 +135,7 @@ Public Module CategoryTests
         Same("0|0|0|0", Query("SELECT (SELECT COUNT(*) FROM CusCategory)||'|'||(SELECT COUNT(*) FROM CusRecipes)||'|'||(SELECT COUNT(*) FROM CusRecipeTemp)||'|'||(SELECT COUNT(*) FROM TextFiller)"), "what the book held")
         Same(0, g_bookid, "the open book")
         Shown(Of frmStart)()
+        Check(setup.IsDisposed, "the deleted book's setup screen is closed")
     End Sub
 
 End Module

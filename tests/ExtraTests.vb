@@ -95,6 +95,12 @@ Public Module ExtraTests
                 End Sub)
         Click(recipe, "Preview")
         Same(New Size(550, 850), shown, "the page shown")
+        ' A recipe in parts, one of them stored with no subheading.
+        Exec("INSERT INTO CusRecipeTemp(RecipeID,Subheading,Ingredients) VALUES((SELECT id FROM CusRecipes),'Soup','1 lb. beans')")
+        Exec("INSERT INTO CusRecipeTemp(RecipeID,Ingredients) VALUES((SELECT id FROM CusRecipes),'1 ham bone')")
+        Click(recipe.ckMultiPart)
+        Dialogs(Answer("Close"))
+        Click(recipe, "Preview")
         Using page As New Bitmap(Path.Combine(Application.StartupPath, "output.png"))
             Dim inked As Integer = 0
             For y As Integer = 0 To 400 Step 2

@@ -15,6 +15,8 @@ Public Module FillerTests
         Dim recipe As frmRecipe = FillerSection()
         Dialogs(Sub(f)
                     Dim filler As frmFiller = CType(f, frmFiller)
+                    Click(filler, "Prev Filler")
+                    Same("Text Filler #1", filler.lblCount.Text, "back from the only, blank filler")
                     filler.txtTitle.Text = "Grace"
                     filler.txtContent.Text = "Bless this food."
                     filler.txtAuthor.Text = "Ann Lee"
@@ -51,6 +53,21 @@ Public Module FillerTests
         Happen(recipe.listRecipe, "DoubleClick")
         Same("Missing Content", Messages(0), "a filler needs content")
         Same("Amen.", Query("SELECT Filler FROM TextFiller"), "the filler saved")
+    End Sub
+
+    Public Sub RecipesMoveToSectionsPastTheFiller()
+        Dim ids() As Integer = BookWithSections("Soups", "Stews")
+        Exec("UPDATE OPPINQ SET TextFiller='Y'")
+        AddRecipe(ids(0), "SOUP 1", 1)
+        AddRecipe(ids(0), "SOUP 2", 2)
+        Dim recipe As frmRecipe = EditRecipes()
+        recipe.listSection.SelectedIndex = 1
+        Dialogs(Answer("OK"))
+        recipe.txtToSection.Text = "C"
+        Same("Invalid section letter.", Messages(0), "a letter past the last section")
+        recipe.txtMoveRecipe.Text = "1"
+        Enter(recipe.txtToSection, "B")
+        Same("SOUP 1", Titles(ids(1)), "moved to B")
     End Sub
 
 End Module

@@ -239,6 +239,18 @@ Public Module Harness
     End Sub
 
     ''' <summary>
+    ''' Types text into an empty box key by key, as the keyboard does, so the box's own limits hold.
+    ''' </summary>
+    Public Sub Type(ByVal box As TextBox, ByVal text As String)
+        box.Text = ""
+        For Each c As Char In text
+            Dim m As Message = Message.Create(box.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)
+            GetType(TextBox).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, New Object() {m})
+        Next
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
     ''' Raises a control's event the way Windows does, by its On method: "DoubleClick", "Leave"...
     ''' </summary>
     Public Sub Happen(ByVal target As Control, ByVal eventName As String)

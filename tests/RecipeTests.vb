@@ -93,8 +93,9 @@ Public Module RecipeTests
         Same("SOUP 1", recipe.txtTitle.Text, "a recipe by number")
         Click(recipe, "EXIT")
         Dialogs(Answer("OK"))
-        Enter(recipe.txtEditRecipe, "4")
-        Same("4 is a invalid number!", Messages(0), "a number past the list")
+        Type(recipe.txtEditRecipe, "10")
+        Press(recipe.txtEditRecipe, Keys.Enter)
+        Same("10 is a invalid number!", Messages(0), "a number past the list")
         Check(recipe.Panel1.Visible, "the list stays")
     End Sub
 
@@ -120,16 +121,30 @@ Public Module RecipeTests
         Dialogs(Answer("OK"))
         Click(recipe, "Next Part")
         Same("There is a duplicate part in this receipt.", Messages(0), "a part typed twice")
-        recipe.txtSubheading.Text = ""
-        recipe.txtIngredients.Text = ""
-        recipe.txtMethod.Text = ""
+        recipe.txtSubheading.Text = "Topping"
+        recipe.txtIngredients.Text = "1 c. cream"
+        recipe.txtMethod.Text = "Whip."
         Click(recipe, "Prev Part")
         Same("Filling", recipe.txtSubheading.Text, "Prev Part")
+        Click(recipe, "Next Part")
+        Same("Topping", recipe.txtSubheading.Text, "the part kept by Prev Part")
+        Click(recipe, "Prev Part")
         Click(recipe, "Prev Part")
         Same("Crust", recipe.txtSubheading.Text, "the first part")
         Click(recipe, "EXIT")
         Same("Y", Query("SELECT MultiPart FROM CusRecipes"), "the recipe is in parts")
-        Same("Crust 2 c. flour|Filling 6 apples", Query("SELECT Subheading||' '||Ingredients FROM CusRecipeTemp ORDER BY id"), "its parts")
+        Same("Crust 2 c. flour|Filling 6 apples|Topping 1 c. cream", Query("SELECT Subheading||' '||Ingredients FROM CusRecipeTemp ORDER BY id"), "its parts")
+        ' Leaving an earlier recipe stores whether it is in parts.
+        AddRecipe(ids(0), "PEACH PIE", 2, "4 peaches")
+        recipe.listSection.SelectedIndex = 0
+        Enter(recipe.txtEditRecipe, "1")
+        Click(recipe.ckMultiPart)
+        Click(recipe, "EXIT")
+        Same("N|0", Query("SELECT MultiPart||'|'||(SELECT COUNT(*) FROM CusRecipeTemp) FROM CusRecipes WHERE Title='APPLE PIE'"), "the recipe no longer in parts")
+        Enter(recipe.txtEditRecipe, "1")
+        Click(recipe.ckMultiPart)
+        Click(recipe, "EXIT")
+        Same("Y|1", Query("SELECT MultiPart||'|'||(SELECT COUNT(*) FROM CusRecipeTemp) FROM CusRecipes WHERE Title='APPLE PIE'"), "the recipe in parts again")
     End Sub
 
     Public Sub DeleteAndMoveRecipes()
@@ -149,10 +164,13 @@ Public Module RecipeTests
         Enter(recipe.txtToSection, "B")
         Same("SOUP 3", Titles(ids(0)), "the section moved from")
         Same("STEW|SOUP 1", Titles(ids(1)), "the section moved to")
-        Dialogs(Answer("OK"), Answer("OK"))
+        Dialogs(Answer("OK"), Answer("OK"), Answer("OK"))
         Enter(recipe.txtDelRecipe, "5")
         recipe.txtToSection.Text = "C"
-        Same("5 is a invalid number!|Invalid section letter.", String.Join("|", Messages.ToArray()), "the checks")
+        Enter(recipe.txtDelRecipe, "1.5")
+        Same("5 is a invalid number!|Invalid section letter.", String.Join("|", Messages.GetRange(0, 2).ToArray()), "the checks")
+        Check(Messages(2).StartsWith("An error occurred."), "a number that is no whole number: " & Messages(2))
+        Same("SOUP 3", Titles(ids(0)), "nothing deleted")
     End Sub
 
     Public Sub ExitRemovesAnEmptyRecipeAndWantsATitle()

@@ -42,13 +42,14 @@ Public Module ReportTests
 
     Public Sub PrintRecipePrinted()
         TwoSectionBook()
+        Exec("INSERT INTO CusRecipeTemp(RecipeID,Ingredients,Method) VALUES((SELECT id FROM CusRecipes WHERE Title='APPLE PIE'),'1 c. cream','Whip.')")
         Dim recipe As frmRecipe = EditRecipes()
         recipe.listSection.SelectedIndex = 1
         Enter(recipe.txtEditRecipe, "1")
         Dialogs(Answer("OK"), Answer("OK"))
         Click(recipe, "Print Recipe")
         Dim printed As String = PrintedText()
-        For Each line As String In New String() {"(Single Recipe Print)", "Section: B - Desserts", "APPLE PIE", "( Serves 8 )", "Crust", "6 apples", "Ann Lee"}
+        For Each line As String In New String() {"(Single Recipe Print)", "Section: B - Desserts", "APPLE PIE", "( Serves 8 )", "Crust", "6 apples", "1 c. cream", "Ann Lee"}
             Check(printed.Contains(line), line & " printed: " & printed)
         Next
     End Sub

@@ -25,28 +25,34 @@ Public Module SubmitTests
     End Function
 
     Public Sub SubmitWritesTheBookAndTheReport()
+        ' Another book comes first, so this one is not book 1.
+        Dim old As Integer = NewBook("050", "CCD")
+        Exec("UPDATE OPPINQ SET Typist='Zed Old' WHERE id=?", old)
+        AddRecipe(Exec("INSERT INTO CusCategory(BookID,CategoryID,Category) VALUES(?,'A','Old Section')", old), "OLD SOUP", 1)
         Dim ids() As Integer = TwoSectionBook()
         Exec("UPDATE OPPINQ SET Coupon='Y',Price='12.50',SH='3.00',Name='St. Mark''s Guild',Address1='1 Main St.',Address2='',CS='Springfield',TextFiller='Y'")
-        Exec("INSERT INTO TextFiller(BookID,Title,Filler,Author) VALUES(1,'Grace','Bless this food.','Ann Lee')")
+        Exec("INSERT INTO TextFiller(BookID,Title,Filler,Author) VALUES((SELECT id FROM OPPINQ WHERE ProNum='100'),'Grace','Bless this food.','Ann Lee')")
         Dim pie As String = Query("SELECT id FROM CusRecipes WHERE Title='APPLE PIE'")
         Exec("INSERT INTO CusRecipeTemp(RecipeID,Subheading,Ingredients,Method) VALUES(?,'Crust','2 c. flour','Mix.')", pie)
+        Exec("INSERT INTO CusRecipeTemp(RecipeID,Ingredients,Method) VALUES(?,'1 c. cream','Whip.')", pie)
         Submit("Ann Lee" & vbCrLf & "Cy Young", "Bob Ray")
         Dim book As String = File.ReadAllText("deliver.bch")
         Same(":CTL1", Text.Encoding.ASCII.GetString(File.ReadAllBytes("deliver.bch"), 0, 5), "the file's first bytes, in the ANSI code page")
         Dim order() As String = {":CTL1 N/C(N) FOLD(N) SORT(Y) RUN(2) FORMAT(1) COUPON(Y) TOC(Y) BKS()", "PRINT( DELIVER )", _
             ":CTL2 BOOK PRICE($12.50) S&H($3.00)", ":NAME  St. Mark's Guild", ":ADDR  1 Main St.", ":ADDR  Springfield", _
             ":T  <CE>Grace <NL>Bless this food.<SIG>Ann Lee", "SOUPS", "BEAN SOUP", ":3  1 lb. beans", ":4  Soak overnight.", "PEA SOUP", _
-            "DESSERTS", "APPLE PIE", "(Serves 8)", ":6  Crust", ":3  2 c. flour", ":4  Mix.", ":6  Filling", ":3  6 apples", ":5"}
+            "DESSERTS", "APPLE PIE", "(Serves 8)", ":6  Crust", ":3  2 c. flour", ":4  Mix.", ":6  Filling", ":3  6 apples", ":3  1 c. cream", ":5"}
         InOrder(book, order)
         Same(1, Text.RegularExpressions.Regex.Matches(book, ":6  Crust").Count, "the repeated part is gone")
         Check(File.Exists("C:/Temp/deliver.bch"), "the copy in C:\Temp")
         Dim summary As String = File.ReadAllText("summary.txt")
-        For Each line As String In New String() {"Ann Lee, Typist", "Cy Young, Typist", "Bob Ray, Proofreader", "Total Number of Recipes: 3"}
+        For Each line As String In New String() {"Ann Lee, Typist", "Cy Young, Typist", "Bob Ray, Proofreader", "Total Number of Recipes: 3", "Dividers: 2 "}
             Check(summary.Contains(line), line & " in the report: " & summary)
         Next
+        Check(Not summary.Contains("Zed Old") AndAlso Not summary.Contains("Old Section"), "nothing of the other book in the report: " & summary)
         Check(Messages(0).StartsWith("A recipe file named deliver.bch has been created"), "the message")
         Check(PrintedText().Contains("DELIVER REPORT"), "the report printed")
-        Same("Ann Lee" & vbCrLf & "Cy Young|Bob Ray", Query("SELECT Typist||'|'||ProofReader FROM OPPINQ"), "the names saved")
+        Same("Ann Lee" & vbCrLf & "Cy Young|Bob Ray", Query("SELECT Typist||'|'||ProofReader FROM OPPINQ WHERE ProNum='100'"), "the names saved")
     End Sub
 
     Public Sub SubmitWithoutTypistWritesNothing()
