@@ -357,8 +357,8 @@ Partial Public Class frmRecipe
             If txtToSection.Text <> "" Then
                 ' Asc takes the first character of the trimmed text. Text that is only spaces
                 ' trims to empty, Asc raises, and errHandle takes it.
-                ' The Text Filler entry is no section, so it takes no letter here.
                 Dim idx As Integer = Asc(txtToSection.Text.ToUpper.Trim)
+                ' The Text Filler entry is no section, so it takes no letter here.
                 If idx < 65 OrElse idx > listSection.Items.Count + IIf(g_TextFiller = "Y", 63, 64) Then
                     MessageBox.Show("Invalid section letter.")
                     txtToSection.Text = ""
