@@ -237,8 +237,11 @@ Partial Public Class frmRecipe
         cmd = New OleDbCommand(sSql, conn)
         cmd.Parameters.Add("@RecipeID", OleDbType.Integer).Value = id
         conn.Open()
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
     End Sub
 
     ''' <summary>

@@ -11,6 +11,7 @@ Partial Public Class frmRecipe
         Dim savedCursor As System.Windows.Forms.Cursor = Cursor.Current
         Dim lineCounter, numIngredient, numMethod, sectionType As Integer
         Dim ingredient, method, sLine, aSubHdr(), aIngre(), aMetho() As String
+        Dim stmRead As StreamReader = Nothing
 
         Cursor.Current = Cursors.WaitCursor
         Try
@@ -33,7 +34,7 @@ Partial Public Class frmRecipe
                 ckMultiPart.Checked = True
             End If
             Dim tb As DataTable
-            Dim stmRead As StreamReader = File.OpenText("recpadtemp.txt")
+            stmRead = File.OpenText("recpadtemp.txt")
             Dim dRow As DataRow
 
             ' Each line carries a two-character tag in positions 0 and 1, and its text starts at
@@ -160,6 +161,7 @@ Partial Public Class frmRecipe
             ' the temporary file stays for another import.
             If File.Exists("recpadtemp.txt") Then File.Delete("recpadtemp.txt")
         Catch
+            If stmRead IsNot Nothing Then stmRead.Close()
             errHandle()
         End Try
         Cursor.Current = savedCursor
@@ -200,6 +202,7 @@ Partial Public Class frmRecipe
             If SpellingForm.Start(txtTitle) Then
                 SpellingForm.ShowDialog()
             End If
+            SpellingForm.Dispose()
             txtTitle.HideSelection = True
 
             'For Subtitle
@@ -208,6 +211,7 @@ Partial Public Class frmRecipe
             If SpellingForm.Start(txtSubtitle) Then
                 SpellingForm.ShowDialog()
             End If
+            SpellingForm.Dispose()
             txtSubtitle.HideSelection = True
 
             If ckMultiPart.Checked Then
@@ -260,6 +264,7 @@ Partial Public Class frmRecipe
                     If SpellingForm.Start(txtSubheading) Then
                         SpellingForm.ShowDialog()
                     End If
+                    SpellingForm.Dispose()
                     txtSubheading.HideSelection = True
 
                     txtIngredients.HideSelection = False
@@ -267,6 +272,7 @@ Partial Public Class frmRecipe
                     If SpellingForm.Start(txtIngredients) Then
                         SpellingForm.ShowDialog()
                     End If
+                    SpellingForm.Dispose()
                     txtIngredients.HideSelection = True
 
                     txtMethod.HideSelection = False
@@ -274,6 +280,7 @@ Partial Public Class frmRecipe
                     If SpellingForm.Start(txtMethod) Then
                         SpellingForm.ShowDialog()
                     End If
+                    SpellingForm.Dispose()
                     txtMethod.HideSelection = True
 
                     tbMultipart.Rows(Me.multiID)("Subheading") = txtSubheading.Text
@@ -298,6 +305,7 @@ Partial Public Class frmRecipe
                 If SpellingForm.Start(txtIngredients) Then
                     SpellingForm.ShowDialog()
                 End If
+                SpellingForm.Dispose()
                 txtIngredients.HideSelection = True
 
                 'for Method
@@ -306,6 +314,7 @@ Partial Public Class frmRecipe
                 If SpellingForm.Start(txtMethod) Then
                     SpellingForm.ShowDialog()
                 End If
+                SpellingForm.Dispose()
                 txtMethod.HideSelection = True
             End If
 
@@ -317,6 +326,7 @@ Partial Public Class frmRecipe
                 If SpellingForm.Start(txtNotes) Then
                     SpellingForm.ShowDialog()
                 End If
+                SpellingForm.Dispose()
                 txtNotes.HideSelection = True
             End If
 
@@ -438,8 +448,8 @@ Partial Public Class frmRecipe
     ''' single ingredients and method, then notes, at most two submitter lines, and a footer.
     ''' </summary>
     Private Sub BuildRecipe()
+        Dim stmWrite As StreamWriter = Nothing
         Try
-            Dim stmWrite As StreamWriter
             Dim sourceIngred() As String
             Dim sourceMeth() As String
             Dim sourceIngF() As String
@@ -645,6 +655,7 @@ Partial Public Class frmRecipe
             stmWrite.Close()
 
         Catch
+            If stmWrite IsNot Nothing Then stmWrite.Close()
             errHandle()
         End Try
     End Sub

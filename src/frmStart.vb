@@ -279,10 +279,10 @@ Public Class frmStart
 
 
     ''' <summary>
-    ''' total is ByRef and receives the recipe count, counted across every CusRecipes row with no
-    ''' book filter.
+    ''' total is ByRef and receives the recipe count of the open book.
     ''' </summary>
     Private Sub buildSum(ByRef total As Integer)
+        Dim sw As System.IO.StreamWriter = Nothing
 
         Try
 
@@ -322,7 +322,6 @@ Public Class frmStart
             If objDataReader.HasRows = True Then
 
                 ' create a new datafile with the stream writer
-                Dim sw As System.IO.StreamWriter
                 sw = System.IO.File.CreateText("summary.txt")
 
                 sw.WriteLine("")
@@ -465,6 +464,7 @@ Public Class frmStart
 
         Catch
 
+            If sw IsNot Nothing Then sw.Close()
             errHandle()
 
         End Try
