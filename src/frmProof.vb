@@ -94,62 +94,62 @@ Public Class frmProof
             Return False
         End If
 
-        Dim sw As StreamWriter = File.CreateText("proof.txt")
-        sw.WriteLine("")
-        sw.WriteLine("RECIPE  PROOF")
-        sw.WriteLine("")
-        sw.WriteLine(DateTime.Now.ToString)
-        sw.WriteLine("=================================================================")
-        sw.WriteLine("")
-        While dr.Read()
-            Dim mycn As New OleDb.OleDbConnection(strConn)
-            Dim mycm As New OleDb.OleDbCommand("SELECT id,Title,Subtitle,Ingredients,Method,Submitter,RecipeNotes,MultiPart FROM CusRecipes WHERE Category=? ORDER BY Sequency", mycn)
-            mycm.Parameters.AddWithValue("Category", dr(0))
-            mycn.Open()
-            Dim rd As OleDb.OleDbDataReader = mycm.ExecuteReader()
-            While rd.Read()
-                sw.WriteLine("Section: " & dr(1) & " - " & dr(2))
-                sw.WriteLine(CStr(IIf(rd.IsDBNull(1), "", rd(1))).ToUpper)
-                If Not rd.IsDBNull(2) AndAlso rd(2) <> "" Then sw.WriteLine("( " & rd(2) & " )")
-                sw.WriteLine("")
-                If Not rd.IsDBNull(7) AndAlso rd(7) = "Y" Then
-                    Dim pcn As New OleDb.OleDbConnection(strConn)
-                    Dim pcm As New OleDb.OleDbCommand("SELECT Subheading,Ingredients,Method FROM CusRecipeTemp WHERE RecipeID=? ORDER BY id", pcn)
-                    pcm.Parameters.AddWithValue("RecipeID", rd(0))
-                    pcn.Open()
-                    Dim pr As OleDb.OleDbDataReader = pcm.ExecuteReader()
-                    While pr.Read()
-                        If Not pr.IsDBNull(0) AndAlso pr(0) <> "" Then sw.WriteLine(pr(0))
-                        sw.WriteLine("")
-                        WriteBlock(sw, pr(1))
-                        WriteBlock(sw, pr(2))
-                    End While
-                    pr.Close()
-                    pcn.Close()
-                Else
-                    WriteBlock(sw, rd(3))
-                    WriteBlock(sw, rd(4))
-                End If
-                WriteBlock(sw, rd(6))
-                If Not rd.IsDBNull(5) AndAlso rd(5) <> "" Then
-                    ' At most two submitter lines, as on the single recipe print.
-                    Dim aSubTemp() As String = CStr(rd(5)).Split(vbCrLf)
-                    Dim subIdx As Integer
-                    For subIdx = 0 To Math.Min(1, aSubTemp.GetUpperBound(0))
-                        sw.WriteLine(aSubTemp(subIdx).Trim)
-                    Next
+        Using sw As StreamWriter = File.CreateText("proof.txt")
+            sw.WriteLine("")
+            sw.WriteLine("RECIPE  PROOF")
+            sw.WriteLine("")
+            sw.WriteLine(DateTime.Now.ToString)
+            sw.WriteLine("=================================================================")
+            sw.WriteLine("")
+            While dr.Read()
+                Dim mycn As New OleDb.OleDbConnection(strConn)
+                Dim mycm As New OleDb.OleDbCommand("SELECT id,Title,Subtitle,Ingredients,Method,Submitter,RecipeNotes,MultiPart FROM CusRecipes WHERE Category=? ORDER BY Sequency", mycn)
+                mycm.Parameters.AddWithValue("Category", dr(0))
+                mycn.Open()
+                Dim rd As OleDb.OleDbDataReader = mycm.ExecuteReader()
+                While rd.Read()
+                    sw.WriteLine("Section: " & dr(1) & " - " & dr(2))
+                    sw.WriteLine(CStr(IIf(rd.IsDBNull(1), "", rd(1))).ToUpper)
+                    If Not rd.IsDBNull(2) AndAlso rd(2) <> "" Then sw.WriteLine("( " & rd(2) & " )")
                     sw.WriteLine("")
-                End If
-                sw.WriteLine("-----------------------------------------------------------------")
-                sw.WriteLine("")
+                    If Not rd.IsDBNull(7) AndAlso rd(7) = "Y" Then
+                        Dim pcn As New OleDb.OleDbConnection(strConn)
+                        Dim pcm As New OleDb.OleDbCommand("SELECT Subheading,Ingredients,Method FROM CusRecipeTemp WHERE RecipeID=? ORDER BY id", pcn)
+                        pcm.Parameters.AddWithValue("RecipeID", rd(0))
+                        pcn.Open()
+                        Dim pr As OleDb.OleDbDataReader = pcm.ExecuteReader()
+                        While pr.Read()
+                            If Not pr.IsDBNull(0) AndAlso pr(0) <> "" Then sw.WriteLine(pr(0))
+                            sw.WriteLine("")
+                            WriteBlock(sw, pr(1))
+                            WriteBlock(sw, pr(2))
+                        End While
+                        pr.Close()
+                        pcn.Close()
+                    Else
+                        WriteBlock(sw, rd(3))
+                        WriteBlock(sw, rd(4))
+                    End If
+                    WriteBlock(sw, rd(6))
+                    If Not rd.IsDBNull(5) AndAlso rd(5) <> "" Then
+                        ' At most two submitter lines, as on the single recipe print.
+                        Dim aSubTemp() As String = CStr(rd(5)).Split(vbCrLf)
+                        Dim subIdx As Integer
+                        For subIdx = 0 To Math.Min(1, aSubTemp.GetUpperBound(0))
+                            sw.WriteLine(aSubTemp(subIdx).Trim)
+                        Next
+                        sw.WriteLine("")
+                    End If
+                    sw.WriteLine("-----------------------------------------------------------------")
+                    sw.WriteLine("")
+                End While
+                rd.Close()
+                mycn.Close()
             End While
-            rd.Close()
-            mycn.Close()
-        End While
-        dr.Close()
-        cn.Close()
-        sw.WriteLine("******  END OF REPORT *****")
-        sw.Close()
+            dr.Close()
+            cn.Close()
+            sw.WriteLine("******  END OF REPORT *****")
+        End Using
         Return True
     End Function
 

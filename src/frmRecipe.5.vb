@@ -14,6 +14,7 @@ Partial Public Class frmRecipe
         '
         ' Creates a tally file using data from the Recipes table in the specified database.
         '
+        Dim sw As StreamWriter = Nothing
         Try
             ' The old file is deleted first, so when no sections are found, no file from an
             ' earlier run is left behind.
@@ -25,7 +26,6 @@ Partial Public Class frmRecipe
             Dim cn As New OleDbConnection(strConn)
             Dim cmd As OleDbCommand
             Dim dr As OleDbDataReader
-            Dim sw As StreamWriter
             Dim str As String
 
             Sql = "SELECT CategoryID, Category, id FROM CusCategory WHERE BookID=" & g_bookid & " ORDER BY CategoryID"
@@ -101,6 +101,7 @@ Partial Public Class frmRecipe
 
 
         Catch
+            If sw IsNot Nothing Then sw.Close()
             errHandle()
         End Try
 
@@ -208,13 +209,13 @@ Partial Public Class frmRecipe
     Private Sub CreateTitleFile()
         ' Creates a title report using data from the Recipes table in the specified file.
         Dim total As Integer = 0
+        Dim sw As StreamWriter = Nothing
         Try
             If (File.Exists("title.txt")) Then
                 File.Delete("title.txt")
             End If
 
             Dim str As String
-            Dim sw As StreamWriter
             Dim cn As New OleDbConnection(strConn)
             Dim cm As OleDbCommand
             Dim dr As OleDbDataReader
@@ -287,6 +288,7 @@ Partial Public Class frmRecipe
 
 
         Catch
+            If sw IsNot Nothing Then sw.Close()
             errHandle()
         End Try
 
