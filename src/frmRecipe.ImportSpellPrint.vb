@@ -5,7 +5,6 @@ Imports System.IO
 Imports System.Data.OleDb
 Imports System.Drawing.Printing
 Partial Public Class frmRecipe
-    Inherits System.Windows.Forms.Form
 
     Private Sub AddRecPad(ByVal multipart As Boolean)
         Dim savedCursor As System.Windows.Forms.Cursor = Cursor.Current

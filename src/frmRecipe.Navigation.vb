@@ -2,10 +2,6 @@ Imports System.Data
 Imports System.Drawing
 Imports System.Drawing.Printing
 Partial Public Class frmRecipe
-    Inherits System.Windows.Forms.Form
-
-#Region " Windows Form Designer generated code "
-#End Region
 
 #Region "Binding Multi-part"
     ''' <summary>

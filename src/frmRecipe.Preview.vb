@@ -1,11 +1,4 @@
 Partial Public Class frmRecipe
-    Inherits System.Windows.Forms.Form
-  
-#Region " Declarations "
-#End Region
-
-#Region "Local Declarations "
-#End Region
 
     Private Sub PrepareRecipe()
         'build the recipe for the preview forms

@@ -1,7 +1,6 @@
 Imports System.Drawing.Printing
 
 Partial Public Class frmRecipe
-    Inherits System.Windows.Forms.Form
 
     Private Sub frmRecipe_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Panel1.Visible = True

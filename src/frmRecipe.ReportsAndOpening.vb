@@ -3,11 +3,6 @@ Imports System.Drawing.Printing
 Imports System.IO
 
 Partial Public Class frmRecipe
-    Inherits System.Windows.Forms.Form
-
-#Region " Windows Form Designer generated code "
-
-#End Region
 
 #Region "Tally Report"
     Private Sub buildTally()

@@ -3,11 +3,6 @@ Option Explicit On
 Imports System.data.OleDb
 
 Partial Public Class frmRecipe
-    Inherits System.Windows.Forms.Form
-
-#Region " Windows Form Designer generated code "
-
-#End Region
 
     ''' <summary>
     ''' Saves the record on screen and moves forward. On the last row it also appends a new blank
