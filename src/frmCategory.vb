@@ -477,7 +477,7 @@ Public Class frmCategory
         cmd.ExecuteNonQuery()
         cn.Close()
     End Sub
-    Private Sub rbNote_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbNotes.CheckedChanged
+    Private Sub cbNotes_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbNotes.CheckedChanged
         Dim wc As Windows.Forms.Cursor = Windows.Forms.Cursor.Current
         Windows.Forms.Cursor.Current = Cursors.WaitCursor
         Try

@@ -44,7 +44,7 @@ Partial Public Class frmRecipe
         Me.Button9 = New System.Windows.Forms.Button()
         Me.btnNexRecipe = New System.Windows.Forms.Button()
         Me.btnPreRecipe = New System.Windows.Forms.Button()
-        Me.btnPrintreicpe = New System.Windows.Forms.Button()
+        Me.btnPrintRecipe = New System.Windows.Forms.Button()
         Me.btnAbbrev = New System.Windows.Forms.Button()
         Me.btnSpellChecking = New System.Windows.Forms.Button()
         Me.plMultipart = New System.Windows.Forms.Panel()
@@ -378,7 +378,7 @@ Partial Public Class frmRecipe
         Me.Panel3.Controls.Add(Me.Button9)
         Me.Panel3.Controls.Add(Me.btnNexRecipe)
         Me.Panel3.Controls.Add(Me.btnPreRecipe)
-        Me.Panel3.Controls.Add(Me.btnPrintreicpe)
+        Me.Panel3.Controls.Add(Me.btnPrintRecipe)
         Me.Panel3.Controls.Add(Me.btnAbbrev)
         Me.Panel3.Controls.Add(Me.btnSpellChecking)
         Me.Panel3.Controls.Add(Me.plMultipart)
@@ -526,18 +526,18 @@ Partial Public Class frmRecipe
         Me.btnPreRecipe.Text = "P&rev Recipe"
         Me.btnPreRecipe.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
-        'btnPrintreicpe
+        'btnPrintRecipe
         '
-        Me.btnPrintreicpe.BackColor = System.Drawing.Color.LightCyan
-        Me.btnPrintreicpe.Image = CType(resources.GetObject("btnPrintreicpe.Image"), System.Drawing.Image)
-        Me.btnPrintreicpe.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.btnPrintreicpe.Location = New System.Drawing.Point(592, 260)
-        Me.btnPrintreicpe.Name = "btnPrintreicpe"
-        Me.btnPrintreicpe.Size = New System.Drawing.Size(128, 32)
-        Me.btnPrintreicpe.TabIndex = 21
-        Me.btnPrintreicpe.TabStop = False
-        Me.btnPrintreicpe.Text = "&Print Recipe"
-        Me.btnPrintreicpe.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.btnPrintRecipe.BackColor = System.Drawing.Color.LightCyan
+        Me.btnPrintRecipe.Image = CType(resources.GetObject("btnPrintRecipe.Image"), System.Drawing.Image)
+        Me.btnPrintRecipe.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnPrintRecipe.Location = New System.Drawing.Point(592, 260)
+        Me.btnPrintRecipe.Name = "btnPrintRecipe"
+        Me.btnPrintRecipe.Size = New System.Drawing.Size(128, 32)
+        Me.btnPrintRecipe.TabIndex = 21
+        Me.btnPrintRecipe.TabStop = False
+        Me.btnPrintRecipe.Text = "&Print Recipe"
+        Me.btnPrintRecipe.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'btnAbbrev
         '

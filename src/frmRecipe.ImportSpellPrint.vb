@@ -346,7 +346,7 @@ Partial Public Class frmRecipe
         txtSubmitter.SelectionLength = 0
     End Sub
 
-    Private Sub btnPrintreicpe_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrintreicpe.Click
+    Private Sub btnPrintRecipe_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrintRecipe.Click
         Dim result As Integer = MessageBox.Show("A recipe will now be printed." + vbCrLf + _
                                                "Click 'OK' to continue, click 'Cancel' to cancel the print request.", _
                                                 "Recipe Printing", MessageBoxButtons.OKCancel, _

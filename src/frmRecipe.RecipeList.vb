@@ -142,7 +142,7 @@ Partial Public Class frmRecipe
 
     End Sub
 
-    Private Sub frmRecipe_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles listSection.KeyDown
+    Private Sub listSection_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles listSection.KeyDown
         If Panel1.Visible = True Then
             ' Letter keys pick a section by position: A (65) is index 0, so C selects index 2.
             ' Only letters up to the item count are accepted, e.g. A to E with five entries.
@@ -183,7 +183,7 @@ Partial Public Class frmRecipe
         txtToSection.Focus()
     End Sub
 
-    Private Sub pbExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
+    Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
         Dim cWait As Cursor = Cursor.Current
         Try
             Cursor.Current = Cursors.WaitCursor

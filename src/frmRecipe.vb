@@ -103,7 +103,7 @@ Partial Public Class frmRecipe
     Friend WithEvents btnPrepart As System.Windows.Forms.Button
     Friend WithEvents btnNextpart As System.Windows.Forms.Button
     Friend WithEvents btnAbbrev As System.Windows.Forms.Button
-    Friend WithEvents btnPrintreicpe As System.Windows.Forms.Button
+    Friend WithEvents btnPrintRecipe As System.Windows.Forms.Button
     Friend WithEvents btnPreRecipe As System.Windows.Forms.Button
     Friend WithEvents btnNexRecipe As System.Windows.Forms.Button
     Friend WithEvents Button9 As System.Windows.Forms.Button
