@@ -454,7 +454,7 @@ Partial Public Class frmRecipe
             Dim sourceIngF() As String
             Dim sourceMF() As String
             Dim item As myList
-            Dim s, t, u, a, b, c, neck, neck2 As Integer
+            Dim s, t, u, a, b, c, i, j As Integer
             Dim ingF, mF, NoteF As String
 
 
@@ -545,8 +545,8 @@ Partial Public Class frmRecipe
                                     If sourceIngred(a).Length > 68 Then
                                         ingF = WordWrap(sourceIngred(a).Trim, 68)
                                         sourceIngF = ingF.Split(vbCrLf)
-                                        For neck = 0 To sourceIngF.GetUpperBound(0)
-                                            stmWrite.WriteLine(sourceIngF(neck).Trim)
+                                        For i = 0 To sourceIngF.GetUpperBound(0)
+                                            stmWrite.WriteLine(sourceIngF(i).Trim)
                                         Next
 
                                     Else
@@ -567,8 +567,8 @@ Partial Public Class frmRecipe
                                     If sourceMeth(a).Length > 68 Then
                                         mF = WordWrap(sourceMeth(a).TrimEnd, 68)
                                         sourceMF = mF.Split(vbCrLf)
-                                        For neck2 = 0 To sourceMF.GetUpperBound(0)
-                                            stmWrite.WriteLine(sourceMF(neck2).Trim)
+                                        For j = 0 To sourceMF.GetUpperBound(0)
+                                            stmWrite.WriteLine(sourceMF(j).Trim)
                                         Next
                                     Else
                                         stmWrite.WriteLine(sourceMeth(a).Trim)
@@ -589,8 +589,8 @@ Partial Public Class frmRecipe
                         If sourceIngred(t).Length > 68 Then
                             ingF = WordWrap(sourceIngred(t).Trim, 68)
                             sourceIngF = ingF.Split(vbCrLf)
-                            For neck = 0 To sourceIngF.GetUpperBound(0)
-                                stmWrite.WriteLine(sourceIngF(neck).Trim)
+                            For i = 0 To sourceIngF.GetUpperBound(0)
+                                stmWrite.WriteLine(sourceIngF(i).Trim)
                             Next
                         Else
                             stmWrite.WriteLine(sourceIngred(t).Trim)
@@ -601,15 +601,15 @@ Partial Public Class frmRecipe
                 stmWrite.WriteLine("")
                 If Not txtMethod.Text = "" Then
                     Dim sourceMFT() As String = txtMethod.Text.Split(vbCrLf)
-                    For neck = 0 To sourceMFT.GetUpperBound(0)
-                        If sourceMFT(neck).Length > 68 Then
-                            mF = WordWrap(sourceMFT(neck).TrimEnd, 68)
+                    For i = 0 To sourceMFT.GetUpperBound(0)
+                        If sourceMFT(i).Length > 68 Then
+                            mF = WordWrap(sourceMFT(i).TrimEnd, 68)
                             sourceMF = mF.Split(vbCrLf)
-                            For neck2 = 0 To sourceMF.GetUpperBound(0)
-                                stmWrite.WriteLine(sourceMF(neck2).Trim)
+                            For j = 0 To sourceMF.GetUpperBound(0)
+                                stmWrite.WriteLine(sourceMF(j).Trim)
                             Next
                         Else
-                            stmWrite.WriteLine(sourceMFT(neck).Trim)
+                            stmWrite.WriteLine(sourceMFT(i).Trim)
                         End If
                     Next
                     stmWrite.WriteLine("")
