@@ -47,7 +47,7 @@ Public Class clsDrawRecipe
             stmFont = System.Reflection.Assembly.GetExecutingAssembly(
                             ).GetManifestResourceStream("ShortCut." & FontResource(i))
             Dim fontdata(stmFont.Length) As Byte
-            stmFont.Read(fontdata, 0, Int(CInt(stmFont.Length)))
+            stmFont.Read(fontdata, 0, CInt(stmFont.Length))
             stmFont.Close()
             Dim nFont As System.IntPtr = System.Runtime.InteropServices.Marshal.AllocHGlobal(
                                         System.Runtime.InteropServices.Marshal.SizeOf(GetType(Byte)) * fontdata.Length)

@@ -299,7 +299,6 @@ Public Class frmStart
 
             strSQL = "SELECT COUNT(CusRecipes.id) FROM CusRecipes INNER JOIN CusCategory ON CusRecipes.Category = CusCategory.id WHERE CusCategory.BookID=?"
             objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
-            objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
             objCommand.Parameters.AddWithValue("BookID", g_bookid)
             objConnection.Open()
             total = objCommand.ExecuteScalar()
