@@ -4,7 +4,7 @@ Imports System.Data.OleDb
 Module Module1
     Public strConn As String = _
             "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _
-            Application.StartupPath.ToString() & _
+            Application.StartupPath & _
             "\shortcut.mdb"
     Public g_bookid As Integer = 0
     Public g_FontName As String = "Microsoft Sans Serif"
@@ -95,7 +95,6 @@ Module Module1
         length = length + 1
         st = st.Trim()
         Dim LineIs As String = ""
-        Dim Blank As Boolean = False
         Dim ret As String = ""
 
         While True
@@ -260,7 +259,6 @@ Module Module1
             Dim tmp As String
             Dim KeyStr() As String
 
-            Dim templine() As String
             Dim linetemp() As String
             Dim linetemp2() As String
             Dim linetemp3() As String
@@ -350,7 +348,6 @@ Module Module1
                     Dim linetmp() As String
                     Dim newlinetemp() As String
                     Dim linetmptemp() As String
-                    Dim Method As String
                     Dim j As Integer
 
                     conn.Open()

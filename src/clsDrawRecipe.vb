@@ -88,7 +88,6 @@ Public Class clsDrawRecipe
             ByVal font As Font, ByVal layout As SizeF, ByVal format As StringFormat, _
             Optional ByVal actual As Boolean = False) As SizeF
         Dim size As SizeF = New SizeF
-        Dim x As Integer = str.Length
 
         ' Height is capped at the page height rather than layout.Height, so wrapping depends
         ' only on the width. With actual = True the measured size is returned unchanged.
@@ -112,7 +111,6 @@ Public Class clsDrawRecipe
         format.LineAlignment = StringAlignment.Near
         Dim height As Integer = 34
 
-        Dim layRect As RectangleF = New RectangleF(left, top, lineWidth, height)
         title = strRecipeTitle.ToUpper.Replace("<R>", Chr(174)).Replace("<C>", Chr(169))
         ' A Nothing string compares equal to "" in VB, so this branch also turns Nothing into
         ' "". strSymbol is rewritten in place to a full path, so it must hold only the bare
@@ -202,15 +200,13 @@ Public Class clsDrawRecipe
         Dim actualSize As SizeF
         Dim lineFont As Font
         Dim colOnePos As Integer
-        Dim colTwoPos As Integer, x As Integer, j As Integer
+        Dim colTwoPos As Integer, x As Integer
         Dim step1 As Integer
         Dim colOneString As String
         Dim colTwoString As String
-        Dim stepUB As Integer
         Dim param() As String, y, z As Integer, v, w As Integer
         Dim colOneLines() As String, colTwoLines() As String, tempLines() As String
         Dim format As StringFormat
-        Dim layout As RectangleF
         Dim height As Integer
         Dim temp As String
 
@@ -235,7 +231,6 @@ Public Class clsDrawRecipe
         ' A single entry skips the two-column split and is drawn in column one only.
         If param.GetUpperBound(0) >= 1 Then
 
-            stepUB = param.GetUpperBound(0)
             ' Entries 0 to n\2 go to column one and the rest to column two, so an odd count
             ' puts the extra entry on the left. For example, five entries (upper bound 4) give
             ' step1 = 2: entries 0–2 on the left and 3–4 on the right.
@@ -319,7 +314,6 @@ Public Class clsDrawRecipe
         Dim j As Integer
         Dim CR() As CharacterRange
         Dim Regs() As Region
-        Dim regBounds As RectangleF
         Dim x As Integer = 0
         Dim y As Integer = 0
         Dim xPos As Integer = left
@@ -417,7 +411,6 @@ Public Class clsDrawRecipe
 
         Dim lineFont As New Font(fnt.Families(0), 10, FontStyle.Bold)
         Dim format As New StringFormat(StringFormatFlags.NoClip)
-        Dim layout As RectangleF
         format.Alignment = StringAlignment.Center
         format.LineAlignment = StringAlignment.Center
 
@@ -435,7 +428,6 @@ Public Class clsDrawRecipe
         Dim actualSize As SizeF
         Dim lineFont As Font
         Dim format As StringFormat
-        Dim layout As RectangleF
         Dim height As Integer
         Dim temp As String
 
@@ -477,7 +469,6 @@ Public Class clsDrawRecipe
         Dim actualSize As SizeF
         Dim lineFont As Font
         Dim format As StringFormat
-        Dim layout As RectangleF
         Dim height As Integer
         Dim temp As String
 

@@ -109,8 +109,7 @@ Public Class frmStart
         ' Attaching pdoc1 means the printer chosen in the dialog is stored in pdoc1's
         ' PrinterSettings. The dialog result itself is not used.
         pDialog1.Document = pdoc1
-        Dim rst As DialogResult
-        rst = pDialog1.ShowDialog
+        pDialog1.ShowDialog()
     End Sub
 
     Private Sub btnCategory_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCategory.Click
