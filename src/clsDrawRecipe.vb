@@ -28,7 +28,7 @@ Public Class clsDrawRecipe
     Private ingLead As Integer = 4
     Private methodLead As Integer = 8
 
-    Private tChar() As Char = {Chr(13), " "}
+    Private tChar() As Char = {vbCr, " "}
 
     <System.Runtime.InteropServices.DllImport("Gdi32.dll", EntryPoint:="AddFontMemResourceEx", CharSet:=System.Runtime.InteropServices.CharSet.Auto, SetLastError:=True)> _
     Private Shared Function AddFontMemResourceEx(ByVal pbFont As IntPtr, _
@@ -214,7 +214,7 @@ Public Class clsDrawRecipe
         ' NULs are trimmed before trailing CRs so that a final CR does not leave an empty last
         ' entry. An empty entry would still count in the upper bound and shift the column
         ' split.
-        ingredients = ingredients.Replace("~", Chr(176)).Replace("<R>", Chr(174)).Replace("<C>", Chr(169)).TrimEnd(Chr(0)).TrimEnd(Chr(13))
+        ingredients = ingredients.Replace("~", Chr(176)).Replace("<R>", Chr(174)).Replace("<C>", Chr(169)).TrimEnd(vbNullChar).TrimEnd(vbCr)
 
         lineFont = New Font(fnt.Families(1), 10, FontStyle.Bold)
         height = 10
@@ -226,7 +226,7 @@ Public Class clsDrawRecipe
         format.Alignment = StringAlignment.Near
         format.LineAlignment = StringAlignment.Near
 
-        param = ingredients.Split(Chr(13))
+        param = ingredients.Split(vbCr)
 
         ' A single entry skips the two-column split and is drawn in column one only.
         If param.GetUpperBound(0) >= 1 Then
@@ -244,12 +244,12 @@ Public Class clsDrawRecipe
             For y = 0 To step1
                 x = left
                 ' Blank entries are skipped without moving the column position.
-                If param(y).Trim.TrimStart(Chr(13)).TrimEnd(Chr(13)) <> "" Then
+                If param(y).Trim.TrimStart(vbCr).TrimEnd(vbCr) <> "" Then
                     colOneString = param(y).Trim.TrimStart(tChar).TrimEnd(tChar).Trim
-                    ' The result is split on Chr(13), so the wrapped text must use CR as its
+                    ' The result is split on vbCr, so the wrapped text must use CR as its
                     ' line break.
                     colOneString = WordWrap(colOneString, 27)
-                    colOneLines = colOneString.Split(Chr(13))
+                    colOneLines = colOneString.Split(vbCr)
 
                     For z = 0 To colOneLines.GetUpperBound(0)
                         colOneString = colOneLines(z).Trim.TrimStart(tChar).TrimEnd(tChar).Trim
@@ -266,10 +266,10 @@ Public Class clsDrawRecipe
 
             For v = step1 + 1 To param.GetUpperBound(0)
                 x = col2Left
-                If param(v).Trim.TrimStart(Chr(13)).TrimEnd(Chr(13)) <> "" Then
+                If param(v).Trim.TrimStart(vbCr).TrimEnd(vbCr) <> "" Then
                     colTwoString = param(v).Trim.TrimStart(tChar).TrimEnd(tChar).Trim
                     colTwoString = WordWrap(colTwoString, 27)
-                    colTwoLines = colTwoString.Split(Chr(13))
+                    colTwoLines = colTwoString.Split(vbCr)
 
                     For w = 0 To colTwoLines.GetUpperBound(0)
                         colTwoString = colTwoLines(w).Trim.TrimStart(tChar).TrimEnd(tChar).Trim
@@ -292,7 +292,7 @@ Public Class clsDrawRecipe
             colOnePos = currentY
             temp = param(0)
             temp = WordWrap(temp, 27)
-            tempLines = temp.Split(Chr(13))
+            tempLines = temp.Split(vbCr)
             For w = 0 To tempLines.GetUpperBound(0)
                 temp = tempLines(w).Trim.TrimStart(tChar).TrimEnd(tChar).Trim
                 actualSize = GetLineSize(g, temp, lineFont, New SizeF(colWidth, height), format, True)
@@ -370,7 +370,7 @@ Public Class clsDrawRecipe
 
         currentY = currentY + methodLead
 
-        strMethod = strMethod.Replace("~", Chr(176)).Replace("<R>", Chr(174)).Replace("<C>", Chr(169)).TrimEnd(Chr(0)).TrimEnd(Chr(13))
+        strMethod = strMethod.Replace("~", Chr(176)).Replace("<R>", Chr(174)).Replace("<C>", Chr(169)).TrimEnd(vbNullChar).TrimEnd(vbCr)
 
         Dim params() As String
         lineFont = New Font(fnt.Families(0), 12)
@@ -379,7 +379,7 @@ Public Class clsDrawRecipe
         format.Alignment = StringAlignment.Near
         format.LineAlignment = StringAlignment.Near
 
-        params = strMethod.Split(Chr(13))
+        params = strMethod.Split(vbCr)
 
         For y As Integer = 0 To params.GetUpperBound(0)
             temp = params(y).Trim.TrimStart(tChar).TrimEnd(tChar).Trim
@@ -433,7 +433,7 @@ Public Class clsDrawRecipe
 
         currentY = currentY + methodLead
 
-        strNotes = strNotes.Replace("~", Chr(176)).Replace("<R>", Chr(174)).Replace("<C>", Chr(169)).TrimEnd(Chr(0)).TrimEnd(Chr(13))
+        strNotes = strNotes.Replace("~", Chr(176)).Replace("<R>", Chr(174)).Replace("<C>", Chr(169)).TrimEnd(vbNullChar).TrimEnd(vbCr)
 
         Dim params() As String
 
@@ -443,7 +443,7 @@ Public Class clsDrawRecipe
         format.Alignment = StringAlignment.Near
         format.LineAlignment = StringAlignment.Near
 
-        params = strNotes.Split(Chr(13))
+        params = strNotes.Split(vbCr)
 
         For y As Integer = 0 To params.GetUpperBound(0)
             temp = params(y).Trim.TrimStart(tChar).TrimEnd(tChar).Trim
@@ -474,7 +474,7 @@ Public Class clsDrawRecipe
 
         currentY = currentY + ingLead
 
-        strName = strName.Replace("~", Chr(176)).Replace("<R>", Chr(174)).Replace("<C>", Chr(169)).TrimEnd(Chr(0)).TrimEnd(Chr(13))
+        strName = strName.Replace("~", Chr(176)).Replace("<R>", Chr(174)).Replace("<C>", Chr(169)).TrimEnd(vbNullChar).TrimEnd(vbCr)
 
         Dim params() As String
 
@@ -485,7 +485,7 @@ Public Class clsDrawRecipe
         format.Alignment = StringAlignment.Far
         format.LineAlignment = StringAlignment.Near
 
-        params = strName.Split(Chr(13))
+        params = strName.Split(vbCr)
 
         For y As Integer = 0 To params.GetUpperBound(0)
             temp = params(y).Trim.TrimStart(tChar).TrimEnd(tChar).Trim

@@ -146,11 +146,11 @@ Partial Public Class frmRecipe
         If Panel1.Visible = True Then
             ' Letter keys pick a section by position: A (65) is index 0, so C selects index 2.
             ' Only letters up to the item count are accepted, e.g. A to E with five entries.
-            If Not e.Alt AndAlso e.KeyValue >= 65 AndAlso e.KeyValue <= listSection.Items.Count + 64 Then
+            If Not e.Alt AndAlso e.KeyValue >= Keys.A AndAlso e.KeyValue < Keys.A + listSection.Items.Count Then
                 Dim cWait As Cursor = Cursor.Current
                 Cursor.Current = Cursors.WaitCursor
                 Try
-                    listSection.SelectedIndex = e.KeyValue - 65
+                    listSection.SelectedIndex = e.KeyValue - Keys.A
                 Catch
                     errHandle()
                 End Try

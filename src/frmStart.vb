@@ -534,7 +534,7 @@ Public Class frmStart
         Dim currentCursor As Cursor = Cursor.Current
         Try
             Cursor.Current = Cursors.WaitCursor
-            Dim source As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & cmdParam.Trim(Chr(34)))
+            Dim source As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & cmdParam.Trim(ControlChars.Quote))
             Dim recipes As New DataTable
             Dim objCommand As New OleDb.OleDbCommand("SELECT CusRecipes.id,CusCategory.CategoryID,Title,Subtitle,Subheading,Ingredients,Method,Submitter,RecipeNotes,Symbol,MultiPart " & _
                 "FROM CusRecipes INNER JOIN CusCategory ON CusRecipes.Category=CusCategory.id ORDER BY CusCategory.CategoryID,Sequency", source)
