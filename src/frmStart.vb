@@ -8,7 +8,7 @@ Public Class frmStart
     ''' Finishedtally.
     ''' </summary>
     Dim srSummary As System.IO.StreamReader
-    Dim tolRecipe As Integer = 0
+    Dim totalRecipe As Integer = 0
 
     Private Sub frmStart_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -255,7 +255,7 @@ Public Class frmStart
                     "Springfield, ST 00001")
                     ' The deliver report goes on top of the proof copy, on the printer picked in
                     ' Check/Change Printer Settings.
-                    buildSum(tolRecipe)
+                    buildSum(totalRecipe)
                     pdoc1.Print()
                 Else
                     MessageBox.Show("File Not Fund!")
